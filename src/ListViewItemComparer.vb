@@ -1,0 +1,87 @@
+''' <summary>
+''' Orders ListView rows by one column. The sign of the column number sets the direction, and ties
+''' fall back to the first-column text.
+''' </summary>
+Public Class ListViewItemComparer : Implements IComparer
+    Dim _column As Integer
+
+    Public Sub New(ByVal col As Integer)
+        On Error GoTo L1
+        _column = col
+L0:
+        On Error Resume Next
+        Return
+L1:
+        Resume L0
+    End Sub
+
+    Public Function Compare(ByVal x As Object, _
+            ByVal y As Object) As Integer Implements IComparer.Compare
+        ' These casts run before the error handler is set, so input that is not a ListViewItem
+        ' throws instead of returning 0.
+        Dim listviewX As ListViewItem = CType(x, ListViewItem)
+        Dim listviewY As ListViewItem = CType(y, ListViewItem)
+        Dim compareResult As Integer = 0
+        Dim ix As Single = 0, iy As Single = 0
+        ' Any error in the comparison goes to L1 and returns Compare. Compare is never assigned,
+        ' so it is 0 and the rows count as equal.
+        On Error GoTo L1
+
+        ' Only the magnitude picks the column. For example, -3 sorts column 3 and then reverses
+        ' the result. Values 0, 6, 7 and others match no case and give 0.
+        Select Case Math.Abs(_column)
+            Case 1
+                'listviewX.SubItems(1) ～ listviewY.SubItems(1)
+                'の順に比較する
+                compareResult = String.Compare( _
+                        listviewX.SubItems(1).Text, _
+                        listviewY.SubItems(1).Text)
+                If compareResult = 0 Then
+                    compareResult = String.Compare(listviewX.Text, listviewY.Text)
+                End If
+            Case 2
+                '2つの列を比較する
+                compareResult = String.Compare( _
+                        listviewX.SubItems(2).Text, _
+                        listviewY.SubItems(2).Text)
+                If compareResult = 0 Then
+                    compareResult = String.Compare(listviewX.Text, listviewY.Text)
+                End If
+            Case 3
+                '2つの列を比較する
+                ix = 定数.dBTxetToNumber(listviewX.SubItems(3).Text)
+                iy = 定数.dBTxetToNumber(listviewY.SubItems(3).Text)
+                compareResult = ix.CompareTo(iy)
+                If compareResult = 0 Then
+                    compareResult = String.Compare(listviewX.Text, listviewY.Text)
+                End If
+            Case 4
+                '2つの列を比較する
+                ix = 定数.dBTxetToNumber(listviewX.SubItems(4).Text)
+                iy = 定数.dBTxetToNumber(listviewY.SubItems(4).Text)
+                compareResult = ix.CompareTo(iy)
+                If compareResult = 0 Then
+                    compareResult = String.Compare(listviewX.Text, listviewY.Text)
+                End If
+            Case 5
+                '2つの列を比較する
+                ix = 定数.dBTxetToNumber(listviewX.SubItems(5).Text)
+                iy = 定数.dBTxetToNumber(listviewY.SubItems(5).Text)
+                compareResult = ix.CompareTo(iy)
+                If compareResult = 0 Then
+                    compareResult = String.Compare(listviewX.Text, listviewY.Text)
+                End If
+            Case 8
+                compareResult = String.Compare(listviewX.Text, listviewY.Text)
+        End Select
+
+        '降順にする
+        Return compareResult * Math.Sign(_column)
+L0:
+        On Error Resume Next
+        Return Compare
+L1:
+        Resume L0
+    End Function
+
+End Class
