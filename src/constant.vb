@@ -8,14 +8,14 @@ Module 定数
         ALBUM_APPLY = 3
     End Enum
     Public Enum COLHI As Short
-        PATH = 0
-        ALBUM = 1
-        TRACK = 2
-        VOLUME = 3
+        FILE_STATUS = 0
+        TRACK_ALBUM = 1
+        TRACK_TRACK = 2
+        TRACK_VOLUME = 3
         ALBUM_GAIN = 4
         TRACK_GAIN = 5
         ALBUM_PATH = 6
-        COPY_PATH = 7
+        TRACK_WORK_NAME = 7
         SORT_PATH = 8
     End Enum
     ''' <summary>

@@ -339,6 +339,17 @@ ErrorFound:
         Resume ExitProc
     End Sub
 
+    Private Sub tsmEnd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmEnd.Click
+        On Error GoTo ErrorFound
+
+        Me.Close()
+ExitProc:
+        On Error Resume Next
+        Exit Sub
+ErrorFound:
+        Resume ExitProc
+    End Sub
+
     Private Sub tsmOption_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmOption.Click
         Dim fm As fmOption = New fmOption
 
