@@ -2106,7 +2106,8 @@ L1:
         Path_Quote(strPath, False)
 
         '初期化
-        sb = New System.Text.StringBuilder
+        ' Room for any path up front: Mono copies a native result back wrongly into a builder that has grown.
+        sb = New System.Text.StringBuilder(MAX_PATH_UNICODE)
         'StringBuilderにパスをセットする
         sb.Append(strPath)
 

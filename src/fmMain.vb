@@ -1033,7 +1033,8 @@ ErrorFound:
         On Error GoTo ErrorFound
 
         prs = New Process()
-        prs.StartInfo.FileName = My.MySettings.Default.ExePath
+        ' Process.Start takes the path in the form of the system it runs on.
+        prs.StartInfo.FileName = My.MySettings.Default.ExePath.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
         ' Shell execute must be off for standard error to be redirected.
         prs.StartInfo.UseShellExecute = False
         prs.StartInfo.RedirectStandardInput = False

@@ -19,7 +19,8 @@ Module WeveGain実行用
         On Error GoTo ErrorFound
 
         prs = New Process()
-        prs.StartInfo.FileName = My.MySettings.Default.ExePath
+        ' Process.Start takes the path in the form of the system it runs on.
+        prs.StartInfo.FileName = My.MySettings.Default.ExePath.Replace("\"c, System.IO.Path.DirectorySeparatorChar)
         prs.StartInfo.UseShellExecute = False
         prs.StartInfo.CreateNoWindow = True
         prs.StartInfo.RedirectStandardOutput = True
