@@ -22,8 +22,12 @@ case "${1:-}" in
     runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
     # My.Settings are written under $HOME: the tests get a HOME of their own
     export HOME="$(mktemp -d)"
+    log="$HOME/xunit.log"
     xvfb-run -a -s "-screen 0 1024x768x24" \
-      mono "$runner" "$top/tests/WaveGainRapper.Tests/bin/Debug/net48/WaveGainRapper.Tests.dll" -parallel none "${@:2}"
+      mono "$runner" "$top/tests/WaveGainRapper.Tests/bin/Debug/net48/WaveGainRapper.Tests.dll" -parallel none -noshadow "${@:2}" | tee "$log"
+    # the closing line in the plain form: N passed, N failed, N skipped
+    grep -aoE 'Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+' "$log" | tail -n 1 |
+      awk -F'[:,] *' '{ printf "xunit: %d passed, %d failed, %d skipped\n", $2 - $4 - $6 - $8, $4 + $6, $8 }'
     ;;
   start)
     cd "$out"

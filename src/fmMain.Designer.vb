@@ -369,7 +369,7 @@ Partial Class fmMain
         '
         'nudVolume
         '
-        Me.nudVolume.AutoSize = True
+        Me.nudVolume.AutoSize = False
         Me.nudVolume.DataBindings.Add(New System.Windows.Forms.Binding("Value", Global.WaveGainRapper.My.MySettings.Default, "Volume", True, System.Windows.Forms.DataSourceUpdateMode.OnPropertyChanged))
         Me.nudVolume.DecimalPlaces = 2
         Me.nudVolume.Font = New System.Drawing.Font("メイリオ", 9.0!)

@@ -82,7 +82,7 @@ Module WaveGain
         Say("Analyzing...")
         Say("")
         Say(" Gain   |  Peak    | Scale | New Peak | Track")
-        Say(" -------|----------|-------|----------|------")
+        Say("--------------------------------------------")
         If unknown IsNot Nothing Then
             Say("Unknown option: " & unknown)
             Return 1

@@ -40,7 +40,9 @@ Friend Module Harness
         Return linuxPath.Replace("/"c, "\"c)
     End Function
 
+    ''' <summary>Saves the settings, which a start reads back, and opens the main window.</summary>
     Friend Function OpenMain() As fmMain
+        Settings.Save()
         Dim fm As New fmMain()
         fm.Show()
         Application.DoEvents()
@@ -121,6 +123,7 @@ Friend Class DialogAnswerer
     Friend ReadOnly Messages As New List(Of String)
     Friend ReadOnly Handlers As New Queue(Of Action(Of Form))
     Friend MessageAnswer As DialogResult = DialogResult.OK
+    Private failure As Exception
     Private WithEvents timer As New Timer With {.Interval = 50}
 
     Friend Sub New()
@@ -136,7 +139,12 @@ Friend Class DialogAnswerer
                 Messages.Add(CStr(text.GetValue(f)))
                 f.DialogResult = MessageAnswer
             ElseIf Handlers.Count > 0 Then
-                Handlers.Dequeue()(f)
+                Try
+                    Handlers.Dequeue()(f)
+                Catch ex As Exception
+                    failure = If(failure, ex)
+                    f.DialogResult = DialogResult.Cancel
+                End Try
             Else
                 Messages.Add("unexpected dialog: " & f.Text)
                 f.DialogResult = DialogResult.Cancel
@@ -153,7 +161,9 @@ Friend Class DialogAnswerer
         CType(GetType(FileDialog).GetField("openSaveButton", flags).GetValue(dialog), Button).PerformClick()
     End Sub
 
+    ''' <summary>A failed check inside a handler fails the test here, past the program's own handlers.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         timer.Dispose()
+        If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
 End Class
