@@ -815,7 +815,7 @@ ErrorFound:
                 intSortColumn = intSortColumn * -1
             Else
                 If intSortColumn Then
-                    intSortColumn = intSelColumn * -System.Math.Sign(intSortColumn)
+                    intSortColumn = intSelColumn * System.Math.Sign(intSortColumn)
                 Else
                     intSortColumn = intSelColumn
                 End If

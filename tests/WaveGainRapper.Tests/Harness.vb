@@ -82,6 +82,12 @@ Friend Module Harness
         Return CType(GetType(fmMain).GetProperty("lsvMain", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(fm), ListView)
     End Function
 
+    ''' <summary>Drops files and folders onto the list, as a drag from a file manager ends.</summary>
+    Friend Sub Drop(ByVal fm As fmMain, ParamArray paths As String())
+        Dim data As New DataObject(DataFormats.FileDrop, paths)
+        CallPrivate(List(fm), "OnDragDrop", New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.Move))
+    End Sub
+
     ''' <summary>Rows as the list holds them, each as its subitem texts.</summary>
     Friend Function Rows(ByVal fm As fmMain) As List(Of String())
         Return List(fm).Items.Cast(Of ListViewItem)().Select(Function(r) r.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text).ToArray()).ToList()
