@@ -1179,7 +1179,7 @@ ErrorFound:
                                         Case 3
                                             sngNum = 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
                                             litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format("{0,6:##0.00} dB", sngNum)
-                                            sngNum = 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text) + 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
+                                            sngNum = 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text) - 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
                                             litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", sngNum)
                                             litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", 0)
                                     End Select
