@@ -917,7 +917,7 @@ Partial Class fmOption
         '
         'nupCopyStopSize
         '
-        Me.nupCopyStopSize.AutoSize = True
+        Me.nupCopyStopSize.AutoSize = False
         Me.nupCopyStopSize.Location = New System.Drawing.Point(74, 0)
         Me.nupCopyStopSize.Margin = New System.Windows.Forms.Padding(3, 0, 3, 0)
         Me.nupCopyStopSize.Maximum = New Decimal(New Integer() {128, 0, 0, 0})
