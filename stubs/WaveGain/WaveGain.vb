@@ -76,7 +76,7 @@ Module WaveGain
         End While
 
         Say(String.Format("WaveGain v{0} Compiled as a stand-in on Mono with libreplaygain", GetType(WaveGain).Assembly.GetName().Version.ToString(3)))
-        If args.Length = 0 Then Return 0
+        If names.Count = 0 Then Return 0
 
         Say("")
         Say("Analyzing...")
