@@ -31,7 +31,7 @@ Public Class FileListTests
         OnUi(Sub(dir)
                  MakeWave(dir, "top.wav", 0.2, 0.1)
                  MakeWave(dir, "sub\inner.wav", 0.2, 0.1)
-                 File.WriteAllText(Path.Combine(dir.Replace("\"c, "/"c), "notes.txt"), "x")
+                 File.WriteAllText(Path.Combine(LinuxPath(dir), "notes.txt"), "x")
                  Settings.IsFolderPath = 1
                  Settings.DefFolderPath = dir
                  Settings.IsSubFolderScan = 0
@@ -85,7 +85,7 @@ Public Class FileListTests
                  Next
                  Row(fm, dir & "\A\1.wav").Selected = True
                  fm.tsbDelete.PerformClick()
-                 Assert.Equal({"2.wav|", "3.wav| -1.00 dB"}, Rows(fm).Select(Function(r) Path.GetFileName(r(0).Replace("\"c, "/"c)) & "|" & r(4)))
+                 Assert.Equal({"2.wav|", "3.wav| -1.00 dB"}, Rows(fm).Select(Function(r) Path.GetFileName(LinuxPath(r(0))) & "|" & r(4)))
                  fm.tsmRDeleteAll.PerformClick()
                  Assert.Empty(Rows(fm))
              End Sub)

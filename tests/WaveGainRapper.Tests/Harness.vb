@@ -41,6 +41,11 @@ Friend Module Harness
         Return linuxPath.Replace("/"c, "\"c)
     End Function
 
+    ''' <summary>The other way round, for the test's own file calls: \a\b is /a/b.</summary>
+    Friend Function LinuxPath(ByVal windowsPath As String) As String
+        Return windowsPath.Replace("\"c, "/"c)
+    End Function
+
     ''' <summary>Saves the settings, which a start reads back, and opens the main window.</summary>
     Friend Function OpenMain() As fmMain
         Settings.Save()
@@ -68,11 +73,11 @@ Friend Module Harness
 
     ''' <summary>Calls a member that the program reaches through an event of its own.</summary>
     Friend Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
-        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance Or BindingFlags.Static
-        Dim t As Type = If(TypeOf target Is Type, CType(target, Type), target.GetType())
+        Dim flags As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance
+        Dim t As Type = target.GetType()
         Do
             Dim m As MethodInfo = t.GetMethods(flags).FirstOrDefault(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
-            If m IsNot Nothing Then Return m.Invoke(If(TypeOf target Is Type, Nothing, target), args)
+            If m IsNot Nothing Then Return m.Invoke(target, args)
             t = t.BaseType
         Loop While t IsNot Nothing
         Throw New MissingMethodException(name)
@@ -100,7 +105,7 @@ Friend Module Harness
 
     ''' <summary>Writes a 16-bit stereo 440 Hz tone of the given peak and returns its path.</summary>
     Friend Function MakeWave(ByVal folder As String, ByVal name As String, ByVal amplitude As Double, Optional ByVal seconds As Double = 2) As String
-        Dim target As String = Path.Combine(folder.Replace("\"c, "/"c), name.Replace("\"c, "/"c))
+        Dim target As String = Path.Combine(LinuxPath(folder), LinuxPath(name))
         Directory.CreateDirectory(Path.GetDirectoryName(target))
         Dim count As Integer = CInt(44100 * seconds)
         Using writer As New BinaryWriter(File.Create(target))
@@ -116,7 +121,7 @@ Friend Module Harness
     End Function
 
     Friend Function Bytes(ByVal file As String) As Byte()
-        Return IO.File.ReadAllBytes(file.Replace("\"c, "/"c))
+        Return IO.File.ReadAllBytes(LinuxPath(file))
     End Function
 End Module
 

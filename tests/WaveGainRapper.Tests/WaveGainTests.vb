@@ -99,12 +99,12 @@ Public Class WaveGainTests
                  Dim quiet As String = MakeWave(dir, "A\quiet.wav", 0.1)
                  Dim soft As String = MakeWave(dir, "A\soft.wav", 0.05)
                  Dim listedTime As New DateTime(2020, 1, 2, 3, 4, 5)
-                 File.SetLastWriteTime(quiet.Replace("\"c, "/"c), listedTime)
+                 File.SetLastWriteTime(LinuxPath(quiet), listedTime)
                  Dim before As Byte() = Bytes(quiet)
                  Settings.RunType = 3
                  Settings.IsCopy = 1
                  Settings.CopyPath = dir & "\out"
-                 Directory.CreateDirectory(dir.Replace("\"c, "/"c) & "/out")
+                 Directory.CreateDirectory(LinuxPath(dir) & "/out")
                  Dim fm As fmMain = OpenMain()
                  Drop(fm, quiet, soft)
                  Using answer As New DialogAnswerer()
@@ -112,16 +112,16 @@ Public Class WaveGainTests
                      Assert.Equal({Resources.msgAlbumApply}, answer.Messages)
                      Assert.Equal(before, Bytes(quiet))
                      Assert.NotEqual(before, Bytes(dir & "\out\A\quiet.wav"))
-                     Assert.True(File.Exists((dir & "\out\A\soft.wav").Replace("\"c, "/"c)))
+                     Assert.True(File.Exists(LinuxPath(dir & "\out\A\soft.wav")))
 
                      Settings.IsCopy = 2
                      Settings.IsTimeStampReset = 1
                      RunAndWait(fm)
                  End Using
                  Dim copy As String = dir & "\out\A\(1) quiet.wav"
-                 Assert.False(File.Exists(quiet.Replace("\"c, "/"c)))
+                 Assert.False(File.Exists(LinuxPath(quiet)))
                  Assert.Equal({copy, dir & "\out\A\(1) soft.wav"}, Rows(fm).Select(Function(r) r(0)).OrderBy(Function(p) p))
-                 Assert.Equal(listedTime, File.GetLastWriteTime(copy.Replace("\"c, "/"c)))
+                 Assert.Equal(listedTime, File.GetLastWriteTime(LinuxPath(copy)))
                  Assert.Equal("89.00 dB|0.00 dB|0.00 dB", Cells(fm, copy))
              End Sub)
     End Sub
@@ -187,14 +187,14 @@ Public Class WaveGainTests
                  Dim gone As String = MakeWave(dir, "gone.wav", 0.1, 0.1)
                  Dim tiny As String = dir & "\tiny.wav"
                  Dim text As String = dir & "\text.wav"
-                 File.WriteAllBytes(tiny.Replace("\"c, "/"c), New Byte(39) {})
-                 File.WriteAllText(text.Replace("\"c, "/"c), New String("x"c, 100))
+                 File.WriteAllBytes(LinuxPath(tiny), New Byte(39) {})
+                 File.WriteAllText(LinuxPath(text), New String("x"c, 100))
                  Dim fm As fmMain = OpenMain()
                  Using answer As New DialogAnswerer()
                      For Each c In {Tuple.Create(gone, Resources.FileCheckErr01), Tuple.Create(tiny, Resources.FileCheckErr06), Tuple.Create(text, Resources.WaveGainErr02)}
                          fm.tsbDeleteAll.PerformClick()
                          Drop(fm, c.Item1)
-                         If c.Item1 = gone Then File.Delete(gone.Replace("\"c, "/"c))
+                         If c.Item1 = gone Then File.Delete(LinuxPath(gone))
                          RunAndWait(fm)
                          Assert.Equal(c.Item2, answer.Messages.Last())
                          Assert.Equal(Drawing.Color.Red, List(fm).Items(0).ForeColor)
