@@ -48,9 +48,9 @@ typedef struct {
 } BY_HANDLE_FILE_INFORMATION;
 #pragma pack(pop)
 
-/* handle table: an open folder search or an open file */
+/* handle table: an open folder search (its folder and pattern) or an open file (its path) */
 #define MAX_HANDLES 256
-static struct { int used; DIR *dir; char folder[PATH_MAX]; char pattern[NAME_MAX + 1]; int fd; } table[MAX_HANDLES];
+static struct { int used; DIR *dir; char path[PATH_MAX]; char pattern[NAME_MAX + 1]; int fd; } table[MAX_HANDLES];
 
 static HANDLE handle_new(void)
 {
@@ -122,7 +122,7 @@ static void fill_find_data(HANDLE h, const char *name, WIN32_FIND_DATA *fd)
     struct stat st;
     memset(fd, 0, sizeof *fd);
     snprintf(fd->cFileName, sizeof fd->cFileName, "%s", name);
-    snprintf(full, sizeof full, "%s/%s", table[h].folder, name);
+    snprintf(full, sizeof full, "%s/%s", table[h].path, name);
     if (lstat(full, &st) != 0) return;
     fd->dwFileAttributes = S_ISLNK(st.st_mode) ? FILE_ATTRIBUTE_ARCHIVE : attributes(full, &st);
     fd->ftCreationTime = to_filetime(st.st_ctim);
@@ -156,10 +156,10 @@ HANDLE FindFirstFile(const char *pattern, WIN32_FIND_DATA *fd)
     char *p = unix_path(pattern), *slash = strrchr(p, '/');
     HANDLE h = handle_new();
     if (h == INVALID_HANDLE) { free(p); return h; }
-    if (slash) { *slash = 0; snprintf(table[h].folder, PATH_MAX, "%s", slash == p ? "/" : p); snprintf(table[h].pattern, NAME_MAX + 1, "%s", slash + 1); }
-    else { snprintf(table[h].folder, PATH_MAX, "."); snprintf(table[h].pattern, NAME_MAX + 1, "%s", p); }
+    if (slash) { *slash = 0; snprintf(table[h].path, PATH_MAX, "%s", slash == p ? "/" : p); snprintf(table[h].pattern, NAME_MAX + 1, "%s", slash + 1); }
+    else { snprintf(table[h].path, PATH_MAX, "."); snprintf(table[h].pattern, NAME_MAX + 1, "%s", p); }
     free(p);
-    table[h].dir = opendir(table[h].folder);
+    table[h].dir = opendir(table[h].path);
     if (!table[h].dir || !FindNextFile(h, fd)) { FindClose(h); return INVALID_HANDLE; }
     return h;
 }
@@ -202,25 +202,20 @@ HANDLE CreateFile(const char *path, uint32_t access_, uint32_t share, uint32_t s
     (void)share; (void)security; (void)disposition; (void)flags; (void)templ;
     if (stat(p, &st) == 0)
         fd = open(p, S_ISDIR(st.st_mode) ? O_RDONLY | O_DIRECTORY : (access_ & GENERIC_WRITE) ? O_WRONLY : O_RDONLY);
-    free(p);
-    if (fd < 0) return INVALID_HANDLE;
+    if (fd < 0) { free(p); return INVALID_HANDLE; }
     h = handle_new();
-    if (h == INVALID_HANDLE) { close(fd); return h; }
-    table[h].fd = fd;
+    if (h == INVALID_HANDLE) close(fd);
+    else { table[h].fd = fd; snprintf(table[h].path, PATH_MAX, "%s", p); }
+    free(p);
     return h;
 }
 
 int GetFileInformationByHandle(HANDLE h, BY_HANDLE_FILE_INFORMATION *info)
 {
     struct stat st;
-    char link[64], target[PATH_MAX];
-    ssize_t n;
     if (!handle_ok(h) || table[h].fd < 0 || fstat(table[h].fd, &st) != 0) return 0;
-    snprintf(link, sizeof link, "/proc/self/fd/%d", table[h].fd);
-    n = readlink(link, target, sizeof target - 1);
-    target[n < 0 ? 0 : n] = 0;
     memset(info, 0, sizeof *info);
-    info->dwFileAttributes = attributes(target, &st);
+    info->dwFileAttributes = attributes(table[h].path, &st);
     info->ftCreationTime = to_filetime(st.st_ctim);
     info->ftLastAccessTime = to_filetime(st.st_atim);
     info->ftLastWriteTime = to_filetime(st.st_mtim);
