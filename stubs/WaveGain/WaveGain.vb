@@ -30,6 +30,7 @@ Module WaveGain
         Public Gain As Double
         Public Peak As Double
         Public Measured As Boolean
+        Public Scale As Double
     End Class
 
     Private Sub Say(ByVal text As String)
@@ -105,17 +106,18 @@ Module WaveGain
             Analyze(w)
             waves.Add(w)
             albumPeak = Math.Max(albumPeak, w.Peak)
-            Dim scale As Double = ScaleFor(w.Gain + offset, w.Peak, noClip)
+            w.Scale = ScaleFor(w.Gain + offset, w.Peak, noClip)
             Say(String.Format(inv, "{0} dB | {1,8:0.000000} | {2,5:0.00} | {3,8:0.000000} | {4}",
                               If(w.Measured, String.Format(inv, "{0,6:0.00}", w.Gain + offset), " -1.#J"),
-                              w.Peak, scale, NewPeak(w.Peak * scale, limiter), name))
+                              w.Peak, w.Scale, NewPeak(w.Peak * w.Scale, limiter), name))
         Next
 
         Dim albumGain As Double = gain_get_album()
         Dim albumMeasured As Boolean = waves.Count > 0 AndAlso albumGain <> GAIN_NOT_ENOUGH_SAMPLES
         albumGain = PINK_REF - albumGain
+        Dim albumScale As Double = ScaleFor(albumGain + offset, albumPeak, noClip)
         If album AndAlso albumMeasured Then
-            Say(String.Format(inv, "Recommended Album Gain: {0:0.00} dB" & vbTab & "Scale: {1:0.0000}", albumGain + offset, ScaleFor(albumGain + offset, albumPeak, noClip)))
+            Say(String.Format(inv, "Recommended Album Gain: {0:0.00} dB" & vbTab & "Scale: {1:0.0000}", albumGain + offset, albumScale))
         End If
 
         If apply Then
@@ -123,9 +125,9 @@ Module WaveGain
                 Dim w As Wave = waves(i)
                 Dim scale As Double = 1
                 If album AndAlso albumMeasured Then
-                    scale = ScaleFor(albumGain + offset, albumPeak, noClip)
+                    scale = albumScale
                 ElseIf Not album AndAlso w.Measured Then
-                    scale = ScaleFor(w.Gain + offset, w.Peak, noClip)
+                    scale = w.Scale
                 End If
                 Say("Applying Gain to file: " & w.Name)
                 WriteWave(w, scale, limiter, dither, bits, i, waves.Count)
