@@ -506,8 +506,9 @@ ErrorFound:
             If .ShowDialog() = DialogResult.OK Then
                 ' The folder of the first selected file becomes the start folder for the next
                 ' dialog and, in folder mode 0, is saved on close.
-                strLastFolderPath = ファイル操作モジュール.Path_FolderUp(.FileNames(0))
-                lsvMain_ItemAdd(.FileNames)
+                Dim strFileNames() As String = Array.ConvertAll(.FileNames, Function(strName) strName.Replace(System.IO.Path.DirectorySeparatorChar, "\"c))
+                strLastFolderPath = ファイル操作モジュール.Path_FolderUp(strFileNames(0))
+                lsvMain_ItemAdd(strFileNames)
             End If
 ExitProc:
             On Error Resume Next
@@ -862,6 +863,7 @@ ErrorFound:
             wkIndex = -1
             strPaths = CType(e.Data.GetData(DataFormats.FileDrop), String())
             For intIndex = 0 To strPaths.Length - 1
+                strPaths(intIndex) = strPaths(intIndex).Replace(System.IO.Path.DirectorySeparatorChar, "\"c)
                 ' Folders are scanned for *.wav, while plain files are taken as dropped, whatever
                 ' their extension.
                 If ファイル操作モジュール.Folder_Check(strPaths(intIndex)) Then

@@ -347,7 +347,7 @@ L1:
         On Error GoTo L1
         fbdOutputBef.SelectedPath = txtOutputBef.Text
         If fbdOutputBef.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
-            txtOutputBef.Text = fbdOutputBef.SelectedPath
+            txtOutputBef.Text = fbdOutputBef.SelectedPath.Replace(System.IO.Path.DirectorySeparatorChar, "\"c)
         End If
 L0:
         On Error Resume Next

@@ -9,7 +9,7 @@ Public Class FileListTests
                  Dim fm As fmMain = OpenMain()
                  Dim start As String = Nothing
                  Using answer As New DialogAnswerer()
-                     answer.Handlers.Enqueue(Sub(f) DialogAnswerer.ChooseFiles(fm.OpenFileDialog, """" & b & """ """ & a & """"))
+                     answer.Handlers.Enqueue(Sub(f) DialogAnswerer.ChooseFiles(fm.OpenFileDialog, """" & LinuxPath(b) & """ """ & a & """"))
                      fm.tsmFileAdd.PerformClick()
                      answer.Handlers.Enqueue(
                          Sub(f)
