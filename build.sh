@@ -22,6 +22,8 @@ case "${1:-}" in
     runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
     # My.Settings are written under $HOME: the tests get a HOME of their own
     export HOME="$(mktemp -d)"
+    # west of UTC, where FILETIME zero has a negative local offset
+    export TZ=America/New_York
     log="$HOME/xunit.log"
     xvfb-run -a -s "-screen 0 1024x768x24" \
       mono "$runner" "$top/tests/WaveGainRapper.Tests/bin/Debug/net48/WaveGainRapper.Tests.dll" -parallel none -noshadow "${@:2}" | tee "$log"

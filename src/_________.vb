@@ -305,6 +305,7 @@ End Function
         If Not idLocation.Equals(IntPtr.Zero) Then
             lpBuffer = New System.Text.StringBuilder(MAX_PATH)
             ltLength = SHGetPathFromIDList(idLocation, lpBuffer)
+            Marshal.FreeCoTaskMem(idLocation)
             Return lpBuffer.ToString()
         End If
 ExitHandler:
@@ -398,9 +399,10 @@ End Function
 '   ファイル名拡張子を取得
 '-----------------------------------------------------------------------
         On Error GoTo ErrorHandler
-        ' Last "." in the whole path; -1 means search from the end. Mid from there keeps the dot:
+        ' Last "." of the file name; -1 means search from the end. Mid from there keeps the dot:
         ' "Song.WAV " gives ".wav".
         stp_vntKey = InStrRev(strPath, ".", -1, CompareMethod.Text)
+        If stp_vntKey < InStrRev(strPath, "\", -1, CompareMethod.Text) Then stp_vntKey = 0
         If 0 < stp_vntKey Then
             strExtension = RTrim(LCase(Mid(strPath, stp_vntKey)))
 
@@ -450,8 +452,10 @@ End Function
                                 '   ファイルタイプ名の登録の有無を確認
                                 If Not regkeyBuffer Is Nothing Then
                                     strBuffer = regkeyBuffer.GetValue("", "")
+                                    regkeyBuffer.Close()
                                 End If
                             End If
+                            regkeyClasses.Close()
                         End If
                         '   OSデフォルトの名称
                         If 0 = strBuffer.Length Then
@@ -464,7 +468,7 @@ End Function
                 End If
         '   ファイルタイプが不明な場合（"ファイル") 2013/02/27
         Else
-            ' A path with no "." at all gets the generic "ファイル".
+            ' A file name with no "." gets the generic "ファイル".
             strBuffer = "ファイル"
         End If
 ExitHandler:
@@ -503,7 +507,7 @@ End Function
         ' The length is measured in Shift_JIS bytes, not characters. Each Japanese character
         ' counts 2, so 140 of them (280 bytes) already get the prefix.
         intByteCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(strPath)
-        If intByteCount > MAX_PATH Then
+        If intByteCount >= MAX_PATH Then
             '   ドライブ指定のパス
             If strPath Like "[a-zA-Z]:\*" Then
                 ' "C:\long\path" becomes "\\?\C:\long\path".
@@ -696,7 +700,7 @@ ErrorHandler:
         Public Sub Clear()
         Dim cFile As cFileInfo
         Dim cFolder As cFolderInfo
-        Dim sotIndex As Short
+        Dim sotIndex As Integer
             On Error GoTo ErrorHandler
             p_Err = 0
             p_Error = ""
@@ -827,14 +831,15 @@ ErrorHandler:
                 ' result is 324,000,000,000 ticks.
                 intResult = FileTimeToLocalFileTime(ulnFileTime, ulnLocalFileTime)
                 If intResult = 0 Then
-                    p_Err = 300
+                    p_Err = 800
                     lngCount = -1
                     GoTo ExitHandler
                 End If
                 ' MinValue plus 1600 years is 1601-01-01. Adding ticks \ 10000 as milliseconds
                 ' gives the local epoch, for example 1601-01-01 09:00 at UTC+9. Times keep
-                ' millisecond precision only.
-                stc_FileTimeBase = stc_FileTimeBase.AddYears(1600).AddMilliseconds(CLng(ulnLocalFileTime) \ 10000)
+                ' millisecond precision only. West of UTC the offset is negative, so the bits are read
+                ' as a signed value.
+                stc_FileTimeBase = stc_FileTimeBase.AddYears(1600).AddMilliseconds(BitConverter.ToInt64(BitConverter.GetBytes(ulnLocalFileTime), 0) \ 10000)
             End If
             findData = New WIN32_FIND_DATA()
             findData.dwFileAttributes = FILE_ATTRIBUTE_READONLY Or FILE_ATTRIBUTE_HIDDEN Or FILE_ATTRIBUTE_SYSTEM Or FILE_ATTRIBUTE_DIRECTORY Or FILE_ATTRIBUTE_ARCHIVE Or FILE_ATTRIBUTE_NORMAL
@@ -955,7 +960,8 @@ ErrorHandler:
 
         Public Sub FoldersSort()
             On Error GoTo ErrorHandler
-            Files.Sort(New Comparison(Of cFileInfo)(AddressOf Compare))
+            ' The same order as Compare, by full path.
+            Folders.Sort(Function(x, y) String.Compare(x.Path, y.Path))
 ExitHandler:
             On Error Resume Next
             Exit Sub
@@ -1170,7 +1176,7 @@ ErrorHandler:
         Public Sub Clear()
         Dim cFile As cFileInfo
         Dim cFolder As cFolderInfo
-        Dim sotIndex As Short
+        Dim sotIndex As Integer
             On Error GoTo ErrorHandler
             p_Path = ""
             p_FileName = ""

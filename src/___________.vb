@@ -60,7 +60,7 @@ Module ファイル操作モジュール
     Private Declare Auto Function FindFirstFile Lib "kernel32" (<MarshalAs(UnmanagedType.LPTStr)> ByVal fileName As String, ByRef findFileData As WIN32_FIND_DATA) As IntPtr
     Private Declare Auto Function FindNextFile Lib "kernel32" (ByVal hFindFile As IntPtr, ByRef lpFindFileData As WIN32_FIND_DATA) As Integer
     Private Declare Function FindClose Lib "kernel32" (ByVal hFindFile As IntPtr) As Integer
-    Private Declare Auto Function SearchPath Lib "kernel32" (<MarshalAs(UnmanagedType.LPTStr)> ByVal lpPath As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpFileName As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpExtension As String, ByVal nBufferLength As UInt32, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpBuffer As System.Text.StringBuilder, <MarshalAs(UnmanagedType.LPTStr)> ByRef lpFilePart As System.Text.StringBuilder) As UInt32
+    Private Declare Auto Function SearchPath Lib "kernel32" (<MarshalAs(UnmanagedType.LPTStr)> ByVal lpPath As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpFileName As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpExtension As String, ByVal nBufferLength As UInt32, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpBuffer As System.Text.StringBuilder, ByRef lpFilePart As IntPtr) As UInt32
     Private Declare Function FileTimeToLocalFileTime Lib "kernel32" (ByRef lpFileTime As UInt64, ByRef lpLocalFileTime As UInt64) As Integer
     Private Declare Function LocalFileTimeToFileTime Lib "kernel32" (ByRef lpLocalFileTime As UInt64, ByRef lpFileTime As UInt64) As Integer
     Private Declare Function FileTimeToSystemTime Lib "kernel32" (ByRef lpFileTime As UInt64, ByRef lpSystemTime As SYSTEMTIME) As Integer
@@ -244,8 +244,8 @@ Module ファイル操作モジュール
     Private sPRAW32bitSPT As String
 
     ''' <summary>
-    ''' Returns the text from the last "." onward, dot included, or "" when there is no dot. For
-    ''' example, "x.wav" gives ".wav".
+    ''' Returns the text from the last "." onward, dot included, or "" when the file name has no
+    ''' dot. For example, "x.wav" gives ".wav".
     ''' </summary>
     Public Function FileExt_Get(ByVal strFile As String) As String
         '機能      : 対象ファイル名の拡張子を取得する
@@ -265,6 +265,7 @@ Module ファイル操作モジュール
         Path_Quote(strFile, False)
         '
         intInStrRev = InStrRev(strFile, ".", -1, CompareMethod.Text)
+        If intInStrRev < InStrRev(strFile, "\", -1, CompareMethod.Text) Then intInStrRev = 0
         If intInStrRev <> 0 Then strWork = Mid(strFile, intInStrRev)
 L0:
         On Error Resume Next
@@ -295,8 +296,9 @@ L1:
         'ファイル名から拡張子を取得
         Path_Quote(strFile, False)
         intInStrRev = InStrRev(strFile, ".", -1, CompareMethod.Text)
-        ' Replaces everything after the last dot. "a.wav" with "mp3" or ".mp3" gives "a.mp3", and
-        ' "a" with "mp3" gives "a.mp3".
+        If intInStrRev < InStrRev(strFile, "\", -1, CompareMethod.Text) Then intInStrRev = 0
+        ' Replaces everything after the last dot of the file name. "a.wav" with "mp3" or ".mp3"
+        ' gives "a.mp3", and "a" with "mp3" gives "a.mp3".
         If intInStrRev Then
             If Left(strExt, 1) = "." Then
                 strWork = Mid(strFile, 1, intInStrRev - 1) + strExt
@@ -852,6 +854,7 @@ L1:
             ' so callers append one themselves.
             sbResult = New System.Text.StringBuilder(MAX_PATH)
             nResult = SHGetPathFromIDList(pIDL, sbResult)
+            Marshal.FreeCoTaskMem(pIDL)
         End If
 
 L0:
@@ -1154,13 +1157,13 @@ L2:
 
         sb = New System.Text.StringBuilder(MAX_PATH_UNICODE)
         ' Works only for paths that exist. On failure strPath is left unchanged.
-        intRet = GetShortPathName(PathW(strPath), sb, MAX_PATH)
+        intRet = GetShortPathName(PathW(strPath), sb, MAX_PATH_UNICODE)
         If intRet > 0 Then
             strPath = sb.ToString
             '大文字、小文字関係なく\\?\UNC\と\\?\置換
             If InStr(strPath, "\\?\UNC\", CompareMethod.Text) > 0 Then
                 'UNC対策
-                strPath = Mid(strPath, 9)
+                strPath = "\\" & Mid(strPath, 9)
             ElseIf InStr(strPath, "\\?\", CompareMethod.Text) > 0 Then
                 ' Removes the "\\?\" prefix added by PathW so callers get a plain path back.
                 strPath = Mid(strPath, 5)
@@ -1190,13 +1193,13 @@ L1:
         '初期化、必要なサイズを取得
 
         sb = New System.Text.StringBuilder(MAX_PATH_UNICODE)
-        intRet = GetLongPathName(PathW(strPath), sb, MAX_PATH)
+        intRet = GetLongPathName(PathW(strPath), sb, MAX_PATH_UNICODE)
         '変換されてればセット
         If intRet > 0 Then
             strPath = sb.ToString
             If InStr(strPath, "\\?\UNC\", CompareMethod.Text) > 0 Then
                 'UNC対策
-                strPath = Mid(strPath, 9)
+                strPath = "\\" & Mid(strPath, 9)
             ElseIf InStr(strPath, "\\?\", CompareMethod.Text) > 0 Then
                 'パスが長い時\\?\が付くので外す
                 strPath = Mid(strPath, 5)
@@ -1758,10 +1761,10 @@ L1:
         Path_Split(strBefFile, strFolders(1), strRenFolder)
 
         Path_Quote(strAftFile, False)
-        ' A new name that lacks either form of the source folder is taken as a bare name and
+        ' A new name that holds neither form of the source folder is taken as a bare name and
         ' placed in the short-form source folder. For example, "b.wav" becomes "<short
         ' folder>\b.wav".
-        If InStr(strAftFile, strFolders(0), CompareMethod.Text) = 0 Or InStr(strAftFile, strFolders(1), CompareMethod.Text) = 0 Then
+        If InStr(strAftFile, strFolders(0), CompareMethod.Text) = 0 And InStr(strAftFile, strFolders(1), CompareMethod.Text) = 0 Then
             'リネーム後のファイルパスにフォルダー名がないとき
             strAftFile = Path_Join(strFolders(1), strAftFile)
         End If
@@ -1871,7 +1874,7 @@ L1:
         '履歴      : 2019/12/03 作成 　SearchPath
 
         Dim intRet As UInt32
-        Dim sFilePart As System.Text.StringBuilder
+        Dim sFilePart As IntPtr
         Dim sPath As System.Text.StringBuilder
         Dim strRet As String
         Dim strPath As String
@@ -1901,7 +1904,8 @@ L1:
         strStandard = vbNullString '拡張子指定なし
         lngRet = MAX_PATH    'バッファのサイズ
         sPath = New System.Text.StringBuilder(MAX_PATH)
-        sFilePart = New System.Text.StringBuilder(MAX_PATH)
+        ' SearchPath points sFilePart into sPath, so it is taken as a bare pointer.
+        sFilePart = IntPtr.Zero
         ' A null search path makes SearchPath use the system search order. Results longer than
         ' MAX_PATH are not returned.
         intRet = SearchPath(strPath, strFileName, strStandard, lngRet, sPath, sFilePart)

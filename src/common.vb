@@ -273,15 +273,15 @@ LABEL_LogFileOut_Err:
             ' conversion. Example: 0.5 s becomes 500.
             cntChk = 1000
             cntCurrent = GetTickCount()
-            cntPreviousEvents = cntCurrent + (sngIntervalSecond * cntChk)
-            cntPreviousSleep = cntCurrent + (sngSleepSecond * cntChk)
+            cntPreviousEvents = cntCurrent + CLng(sngIntervalSecond * cntChk)
+            cntPreviousSleep = cntCurrent + CLng(sngSleepSecond * cntChk)
             While cntPreviousSleep > cntCurrent
                 If cntPreviousEvents <= cntCurrent Then
                     System.Windows.Forms.Application.DoEvents()
                     ' Moves the next event time past the current time, so missed intervals cause
                     ' only one DoEvents call.
                     Do
-                        cntPreviousEvents = cntPreviousEvents + (sngIntervalSecond * cntChk)
+                        cntPreviousEvents = cntPreviousEvents + CLng(sngIntervalSecond * cntChk)
                     Loop While cntPreviousEvents < cntCurrent
                 End If
                 If cntPreviousSleep > cntPreviousEvents Then
@@ -306,13 +306,13 @@ LABEL_LogFileOut_Err:
             End While
         Else
             QueryPerformanceCounter(cntCurrent)
-            cntPreviousEvents = cntCurrent + (sngIntervalSecond * cntChk)
-            cntPreviousSleep = cntCurrent + (sngSleepSecond * cntChk)
+            cntPreviousEvents = cntCurrent + CLng(sngIntervalSecond * cntChk)
+            cntPreviousSleep = cntCurrent + CLng(sngSleepSecond * cntChk)
             While cntPreviousSleep > cntCurrent
                 If cntPreviousEvents <= cntCurrent Then
                     System.Windows.Forms.Application.DoEvents()
                     Do
-                        cntPreviousEvents = cntPreviousEvents + (sngIntervalSecond * cntChk)
+                        cntPreviousEvents = cntPreviousEvents + CLng(sngIntervalSecond * cntChk)
                     Loop While cntPreviousEvents < cntCurrent
                 End If
                 If cntPreviousSleep > cntPreviousEvents Then
@@ -345,7 +345,8 @@ LABEL_LogFileOut_Err:
         ' Keeps the last four characters, the decimal point and three digits, from the text
         ' rounded to three places.
         strText(1) = Mid(strText(1), Len(strText(1)) - 3)
-        intSecond = Fix(dblSecond)
+        ' Whole seconds from the same rounding, so 0.9996 gives "01.000秒".
+        intSecond = Fix(CDbl(Format(dblSecond, "0.000")))
         intWork = intSecond \ 3600
         If intWork > 0 Then
             strText(0) = strText(0) & CStr(intWork) & "時間"

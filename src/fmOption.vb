@@ -358,7 +358,7 @@ L1:
     ' WaveGain.exeのパス
     Private Sub btnExePath_Click(sender As System.Object, e As System.EventArgs) Handles btnExePath.Click
         On Error GoTo L1
-        ofdExePath.InitialDirectory = txtExePath.Text
+        ofdExePath.InitialDirectory = ファイル操作モジュール.Path_FolderUp(txtExePath.Text)
         If ofdExePath.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             txtExePath.Text = ofdExePath.FileName
         End If

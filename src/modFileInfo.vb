@@ -215,6 +215,7 @@ L1:
       Dim intStorage As IntPtr = New IntPtr()
       Dim blnResult As Boolean = False
       Dim intResult As Integer
+      Dim uintAttributes As UInteger
 
       Dim proc As IntPtr
 
@@ -229,16 +230,18 @@ L1:
          End If
          strSystemFolder = Path_System32Folder() & "\"
       End If
+      ' Converted before redirection is turned off, so a value CUInt rejects leaves it on.
+      uintAttributes = CUInt(intAttributes)
       If intFileSystemRedirectorType = 64 Then
          If InStr(strFile, strSystemFolder, CompareMethod.Text) Then
             Wow64DisableWow64FsRedirection(intStorage)
-            intResult = SetFileAttributes(PathW(strFile), CUInt(intAttributes))
+            intResult = SetFileAttributes(PathW(strFile), uintAttributes)
             Wow64RevertWow64FsRedirection(intStorage)
          Else
-            intResult = SetFileAttributes(PathW(strFile), CUInt(intAttributes))
+            intResult = SetFileAttributes(PathW(strFile), uintAttributes)
          End If
       Else
-         intResult = SetFileAttributes(PathW(strFile), CUInt(intAttributes))
+         intResult = SetFileAttributes(PathW(strFile), uintAttributes)
       End If
       If intResult = 0 Then
          blnResult = True
@@ -290,9 +293,9 @@ L1:
 
       ' The Date default, #12:00:00 AM# (year 1), marks the origin as not yet computed. Adding
       ' 1600 years gives 1 January 1601, the FILETIME epoch. The offset that
-      ' FileTimeToLocalFileTime reports for a zero UTC time is then added, so stored UTC ticks
-      ' convert straight to local dates. For UTC+9 that offset is 324,000,000,000 ticks, \ 10000 =
-      ' 32,400,000 ms.
+      ' FileTimeToLocalFileTime reports for a zero UTC time is then added, read as a signed value
+      ' since it is negative west of UTC, so stored UTC ticks convert straight to local dates.
+      ' For UTC+9 that offset is 324,000,000,000 ticks, \ 10000 = 32,400,000 ms.
       If dateFileTimeOrigin = #12:00:00 AM# Then
          ulngOrigin = 0
          ' If the conversion fails, the origin stays unset, the call reports failure, and the next
@@ -303,7 +306,7 @@ L1:
             GoTo L1
          End If
          dateFileTimeOrigin = dateFileTimeOrigin.AddYears(1600)
-         dateFileTimeOrigin = dateFileTimeOrigin.AddMilliseconds(CDbl(CLng(ulngFileTimeLocal) \ 10000))
+         dateFileTimeOrigin = dateFileTimeOrigin.AddMilliseconds(CDbl(BitConverter.ToInt64(BitConverter.GetBytes(ulngFileTimeLocal), 0) \ 10000))
       End If
 
       ' Strips one pair of surrounding quotes. strPath is a ByVal copy, so the caller's string is
@@ -409,7 +412,7 @@ L2:
             GoTo L1
          End If
          dateFileTimeOrigin = dateFileTimeOrigin.AddYears(1600)
-         dateFileTimeOrigin = dateFileTimeOrigin.AddMilliseconds(CDbl(CLng(ulngFileTimeLocal) \ 10000))
+         dateFileTimeOrigin = dateFileTimeOrigin.AddMilliseconds(CDbl(BitConverter.ToInt64(BitConverter.GetBytes(ulngFileTimeLocal), 0) \ 10000))
       End If
 
       Call Path_Quote(strPath, False)
@@ -575,6 +578,7 @@ L2:
          ' lookup fails, an empty string is returned.
          strPath = New StringBuilder(MAX_PATH)
          lngResult = SHGetPathFromIDList(idlPIDL, strPath)
+         Marshal.FreeCoTaskMem(idlPIDL)
       End If
 
 L0:
@@ -588,7 +592,7 @@ L1:
    End Function
    ''' <summary>
    ''' Removes surrounding quotes, then adds the \\?\ long-path prefix when the Shift_JIS byte count
-   ''' exceeds MAX_PATH.
+   ''' reaches MAX_PATH, which includes the terminator.
    ''' </summary>
    Private Function PathW(objPath As Object) As String
       Dim strPath As String
@@ -600,7 +604,7 @@ L1:
       End If
 
       '  Japanese Length >= 130
-      If Encoding.GetEncoding("Shift_JIS").GetByteCount(strPath) > MAX_PATH Then
+      If Encoding.GetEncoding("Shift_JIS").GetByteCount(strPath) >= MAX_PATH Then
          ' C:\a\b becomes \\?\C:\a\b. For \\server\share\f, one leading backslash is dropped to
          ' give \\?\UNC\server\share\f. Paths of any other form are returned without a prefix.
          If strPath Like "[a-zA-Z]:\*" Then

@@ -21,6 +21,8 @@ Public Class RulesTests
         Assert.Equal("\", ファイル操作モジュール.Path_FolderUp("\a"))
         Assert.Equal("", ファイル操作モジュール.Path_FolderUp("\"))
         Assert.Equal("X:\a", ファイル操作モジュール.Path_FolderUp("X:\a\b"))
+
+        Assert.Equal("\a.b\c.mp3", ファイル操作モジュール.FileExt_Rename("\a.b\c", "mp3"))
     End Sub
 
     <Fact>
@@ -65,6 +67,24 @@ Public Class RulesTests
                  Assert.Equal(New FileInfo(LinuxPath(dir) & "/a.wav").Length, scan.Files.First(Function(f) f.FileName = "a.wav").Size)
                  scan.Clear()
                  Assert.Equal(0L, scan.Scan(dir & "\none", "*.wav"))
+
+                 For Each name As String In {"e", "c", "a", "d", "b"}
+                     Directory.CreateDirectory(LinuxPath(dir) & "/" & name)
+                 Next
+                 scan.Clear()
+                 scan.IsSubFolderScan = False
+                 scan.Scan(dir, "?")
+                 scan.FoldersSort()
+                 Assert.Equal({"a", "b", "c", "d", "e"}, scan.Folders.Select(Function(f) f.FileName))
+
+                 ' more files than a Short counts
+                 Dim many As String = Directory.CreateDirectory(LinuxPath(dir) & "/many").FullName
+                 ' made by the shell: under MONO_IOMAP each new name makes Mono search the whole folder
+                 Diagnostics.Process.Start("sh", "-c ""cd '" & many & "' && seq -f %g.wav 0 32768 | xargs touch""").WaitForExit()
+                 scan.Clear()
+                 Assert.Equal(32769L, scan.Scan(WinPath(many), "*.wav"))
+                 scan.Clear()
+                 Assert.Empty(scan.Files)
              End Sub)
     End Sub
 

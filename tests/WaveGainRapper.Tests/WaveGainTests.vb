@@ -28,6 +28,20 @@ Public Class WaveGainTests
                      Next
                  End Using
                  Assert.Equal("v1.0.0", Settings.ExeVer)
+                 ' its button opens the file dialog in the tool's folder
+                 Dim op As New fmOption()
+                 op.Show()
+                 op.trvOptions.SelectedNode = op.trvOptions.Nodes(2)
+                 Dim start As String = Nothing
+                 Using answer As New DialogAnswerer()
+                     answer.Handlers.Enqueue(
+                         Sub(f)
+                             start = op.ofdExePath.InitialDirectory
+                             f.DialogResult = DialogResult.Cancel
+                         End Sub)
+                     op.btnExePath.PerformClick()
+                 End Using
+                 Assert.Equal(tool.Substring(0, tool.LastIndexOf("\"c)), start)
              End Sub)
     End Sub
 
@@ -35,7 +49,8 @@ Public Class WaveGainTests
     Public Sub TrackAnalysisShowsEachFilesVolumeAndGainForTheTarget()
         OnUi(Sub(dir)
                  Dim loud As String = MakeWave(dir, "A\loud.wav", 0.5)
-                 Dim quiet As String = MakeWave(dir, "A\quiet.wav", 0.1)
+                 ' a path longer than 260 characters
+                 Dim quiet As String = MakeWave(dir, New String("a"c, 150) & "\" & New String("b"c, 150) & "\quiet.wav", 0.1)
                  Settings.Volume = 92D
                  Dim fm As fmMain = OpenMain()
                  Drop(fm, loud, quiet)
@@ -103,24 +118,26 @@ Public Class WaveGainTests
                  Dim before As Byte() = Bytes(quiet)
                  Settings.RunType = 3
                  Settings.IsCopy = 1
-                 Settings.CopyPath = dir & "\out"
-                 Directory.CreateDirectory(LinuxPath(dir) & "/out")
+                 ' the copies' paths are longer than 260 characters
+                 Dim out As String = dir & "\" & New String("o"c, 250)
+                 Settings.CopyPath = out
+                 Directory.CreateDirectory(LinuxPath(out))
                  Dim fm As fmMain = OpenMain()
                  Drop(fm, quiet, soft)
                  Using answer As New DialogAnswerer()
                      RunAndWait(fm)
                      Assert.Equal({Resources.msgAlbumApply}, answer.Messages)
                      Assert.Equal(before, Bytes(quiet))
-                     Assert.NotEqual(before, Bytes(dir & "\out\A\quiet.wav"))
-                     Assert.True(File.Exists(LinuxPath(dir & "\out\A\soft.wav")))
+                     Assert.NotEqual(before, Bytes(out & "\A\quiet.wav"))
+                     Assert.True(File.Exists(LinuxPath(out & "\A\soft.wav")))
 
                      Settings.IsCopy = 2
                      Settings.IsTimeStampReset = 1
                      RunAndWait(fm)
                  End Using
-                 Dim copy As String = dir & "\out\A\(1) quiet.wav"
+                 Dim copy As String = out & "\A\(1) quiet.wav"
                  Assert.False(File.Exists(LinuxPath(quiet)))
-                 Assert.Equal({copy, dir & "\out\A\(1) soft.wav"}, Rows(fm).Select(Function(r) r(0)).OrderBy(Function(p) p))
+                 Assert.Equal({copy, out & "\A\(1) soft.wav"}, Rows(fm).Select(Function(r) r(0)).OrderBy(Function(p) p))
                  Assert.Equal(listedTime, File.GetLastWriteTime(LinuxPath(copy)))
                  Assert.Equal("89.00 dB|0.00 dB|0.00 dB", Cells(fm, copy))
              End Sub)
