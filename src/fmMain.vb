@@ -984,7 +984,7 @@ ErrorFound:
 
         On Error GoTo ErrorFound
         If ファイル操作モジュール.File_Check(My.MySettings.Default.ExePath) Then
-            If WeveGain実行用.Exe_VerGet(My.MySettings.Default.ExeVer) Then intReturn = 0
+            If WaveGain実行用.Exe_VerGet(My.MySettings.Default.ExeVer) Then intReturn = 0
         End If
         If intReturn Then
             ffScan = New ファイル操作クラス.cFileScan
@@ -1001,7 +1001,7 @@ ErrorFound:
                         ' Each candidate is written to ExePath before the version check, so if
                         ' none passes, ExePath is left at the last one tried.
                         My.MySettings.Default.ExePath = ffDir.Path
-                        If WeveGain実行用.Exe_VerGet(My.MySettings.Default.ExeVer) Then
+                        If WaveGain実行用.Exe_VerGet(My.MySettings.Default.ExeVer) Then
                             intReturn = 0
                             Exit For
                         End If

@@ -217,7 +217,7 @@ L1:
         ' WaveGain.exeのパス
         My.Settings.ExePath = txtExePath.Text                                               ' WaveGain.exeのパスの取得
         ' This runs after ExePath is assigned, so the stored path is the one just entered.
-        WeveGain実行用.Exe_VerGet(My.Settings.ExeVer)                                        ' WaveGain.exeのバージョンの取得
+        WaveGain実行用.Exe_VerGet(My.Settings.ExeVer)                                        ' WaveGain.exeのバージョンの取得
 
         ' 空き容量
         My.Settings.CopyStopSize = CInt(nupCopyStopSize.Value)                              ' 処理を中止する最低容量の取得

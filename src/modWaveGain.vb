@@ -3,7 +3,7 @@ Option Explicit On
 ''' <summary>
 ''' Asks WaveGain.exe at the saved path for its version.
 ''' </summary>
-Module WeveGain実行用
+Module WaveGain実行用
 
     ''' <summary>
     ''' Runs the tool at ExePath without arguments and takes the version from its banner line, with
