@@ -49,24 +49,24 @@ L1:
                 End If
             Case 3
                 '2つの列を比較する
-                ix = 定数.dBTxetToNumber(listviewX.SubItems(3).Text)
-                iy = 定数.dBTxetToNumber(listviewY.SubItems(3).Text)
+                ix = 定数.dBTextToNumber(listviewX.SubItems(3).Text)
+                iy = 定数.dBTextToNumber(listviewY.SubItems(3).Text)
                 compareResult = ix.CompareTo(iy)
                 If compareResult = 0 Then
                     compareResult = String.Compare(listviewX.Text, listviewY.Text)
                 End If
             Case 4
                 '2つの列を比較する
-                ix = 定数.dBTxetToNumber(listviewX.SubItems(4).Text)
-                iy = 定数.dBTxetToNumber(listviewY.SubItems(4).Text)
+                ix = 定数.dBTextToNumber(listviewX.SubItems(4).Text)
+                iy = 定数.dBTextToNumber(listviewY.SubItems(4).Text)
                 compareResult = ix.CompareTo(iy)
                 If compareResult = 0 Then
                     compareResult = String.Compare(listviewX.Text, listviewY.Text)
                 End If
             Case 5
                 '2つの列を比較する
-                ix = 定数.dBTxetToNumber(listviewX.SubItems(5).Text)
-                iy = 定数.dBTxetToNumber(listviewY.SubItems(5).Text)
+                ix = 定数.dBTextToNumber(listviewX.SubItems(5).Text)
+                iy = 定数.dBTextToNumber(listviewY.SubItems(5).Text)
                 compareResult = ix.CompareTo(iy)
                 If compareResult = 0 Then
                     compareResult = String.Compare(listviewX.Text, listviewY.Text)

@@ -29,7 +29,7 @@ Module 定数
     Public Const FMT_ALBUM_GAIN = "{0,6:#0.00;-#0.00} dB"
     Public Const FMT_TRACK_GAIN = "{0,6:#0.00;-#0.00} dB"
     ''' <summary>
-    ''' Same width as the formats above. This text gives -999 in dBTxetToNumber because no digits
+    ''' Same width as the formats above. This text gives -999 in dBTextToNumber because no digits
     ''' come before " dB".
     ''' </summary>
     Public Const FMT_VOLUME_ERR = "  ?.?? dB"
@@ -42,22 +42,22 @@ Module 定数
     ''' Reads the first number written just before " dB". Returns -999 when nothing matches or
     ''' Single.Parse fails.
     ''' </summary>
-    Public Function dBTxetToNumber(ByVal strdB As String) As Single
+    Public Function dBTextToNumber(ByVal strdB As String) As Single
         Const ERROR_SINGLE = -999.0
         Dim rex As System.Text.RegularExpressions.MatchCollection
 
-        dBTxetToNumber = ERROR_SINGLE
-        On Error GoTo LABEL_FT_dBTxetToNumber_Err
+        dBTextToNumber = ERROR_SINGLE
+        On Error GoTo LABEL_FT_dBTextToNumber_Err
 
         rex = System.Text.RegularExpressions.Regex.Matches(strdB, "(?<dB>[0-9\.\+\-]+) dB", System.Text.RegularExpressions.RegexOptions.IgnoreCase)
         If rex.Count > 0 Then
-            dBTxetToNumber = Single.Parse(rex.Item(0).Groups.Item("dB").Value)
+            dBTextToNumber = Single.Parse(rex.Item(0).Groups.Item("dB").Value)
         End If
 
-LABEL_FT_dBTxetToNumber_Exit:
+LABEL_FT_dBTextToNumber_Exit:
         On Error Resume Next
         Exit Function
-LABEL_FT_dBTxetToNumber_Err:
-        Resume LABEL_FT_dBTxetToNumber_Exit
+LABEL_FT_dBTextToNumber_Err:
+        Resume LABEL_FT_dBTextToNumber_Exit
     End Function
 End Module

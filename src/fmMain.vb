@@ -1174,14 +1174,14 @@ ErrorFound:
                                 Case 0, 2
                                     Select Case My.MySettings.Default.RunType
                                         Case 2
-                                            sngNum = 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text)
+                                            sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text)
                                             litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format("{0,6:##0.00} dB", sngNum)
                                             litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", 0)
                                             litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = ""
                                         Case 3
-                                            sngNum = 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
+                                            sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTextToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
                                             litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format("{0,6:##0.00} dB", sngNum)
-                                            sngNum = 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text) - 定数.dBTxetToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
+                                            sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text) - 定数.dBTextToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
                                             litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", sngNum)
                                             litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", 0)
                                     End Select

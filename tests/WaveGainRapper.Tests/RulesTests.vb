@@ -130,9 +130,9 @@ Public Class RulesTests
 
     <Fact>
     Public Sub DbTextGivesTheNumberBeforeDbOrMinus999()
-        Assert.Equal(89.0F, 定数.dBTxetToNumber(" 89.00 dB"))
-        Assert.Equal(-3.5F, 定数.dBTxetToNumber(" -3.50 dB"))
-        Assert.Equal(-999.0F, 定数.dBTxetToNumber(定数.FMT_VOLUME_ERR))
-        Assert.Equal(-999.0F, 定数.dBTxetToNumber(""))
+        Assert.Equal(89.0F, 定数.dBTextToNumber(" 89.00 dB"))
+        Assert.Equal(-3.5F, 定数.dBTextToNumber(" -3.50 dB"))
+        Assert.Equal(-999.0F, 定数.dBTextToNumber(定数.FMT_VOLUME_ERR))
+        Assert.Equal(-999.0F, 定数.dBTextToNumber(""))
     End Sub
 End Class
