@@ -379,7 +379,7 @@ LABEL_LogFileOut_Err:
         ' to fire at once.
         Select Case Err.LastDllError
             Case ERROR_ALREADY_EXISTS
-                GoTo LABEL_Deley
+                GoTo LABEL_Delay
 
             Case 0
                 WaitTime = -1
@@ -392,7 +392,7 @@ LABEL_LogFileOut_Err:
                 GoTo LABEL_Wait_Exit
         End Select
 
-LABEL_Deley:
+LABEL_Delay:
         ' A negative due time is relative and counted in 100 ns units. Example: 250 ms gives
         ' -2,500,000.
         WaitTime = -intMilliseconds * 10000L
