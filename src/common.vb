@@ -209,10 +209,10 @@ LABEL_LogFileOut_Err:
         If cntChk = -1 Then
             sngNowTime = GetTickCount()
             ' Example: 2500 ticks since the start give 2.5 seconds.
-            TimerSwitch = CType((sngNowTime - dblSPCStartTime) / 1000, Double)
+            TimerSwitch = (sngNowTime - dblSPCStartTime) / 1000
         Else
             QueryPerformanceCounter(sngNowTime)
-            TimerSwitch = CType(sngNowTime - dblSPCStartTime, Double) / CType(cntChk, Double)
+            TimerSwitch = (sngNowTime - dblSPCStartTime) / cntChk
         End If
 
         Select Case sotSwitch

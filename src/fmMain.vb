@@ -923,7 +923,7 @@ ErrorFound:
                 End If
                 intPos = InStrRev(strAlbum, "\", , CompareMethod.Text)
                 If intPos > 0 Then
-                    strAlbum = strAlbum.Substring(CInt(intPos))
+                    strAlbum = strAlbum.Substring(intPos)
                 Else
                     strAlbum = ""
                 End If
@@ -1063,10 +1063,10 @@ ErrorFound:
                 svArgs &= String.Format("-g {0:#0.00;-#0.00} ", My.MySettings.Default.Volume - 89D)
                 ' Dither, limiter, no-clip and bit depth go only to the apply modes. Dither and
                 ' Bits are added only when nonzero.
-                If My.MySettings.Default.Dither Then svArgs &= String.Format("-d {0} ", CInt(My.MySettings.Default.Dither))
+                If My.MySettings.Default.Dither Then svArgs &= String.Format("-d {0} ", My.MySettings.Default.Dither)
                 If My.MySettings.Default.IsLimiter = 1 Then svArgs &= "-t "
                 If My.MySettings.Default.IsNoClip = 1 Then svArgs &= "-n "
-                If My.MySettings.Default.Bits Then svArgs &= String.Format("-b {0} ", CInt(My.MySettings.Default.Bits))
+                If My.MySettings.Default.Bits Then svArgs &= String.Format("-b {0} ", My.MySettings.Default.Bits)
                 ' Extra command text is appended unchanged, so it must already be valid WaveGain
                 ' arguments.
                 If My.MySettings.Default.AddCmd <> "" Then svArgs &= My.MySettings.Default.AddCmd & " "
@@ -1412,7 +1412,7 @@ ErrorFound:
                         sngNum = Single.Parse(strParam)
                         ' The volume shown is the target minus the gain. Example: target 89.00
                         ' with gain 3.50 gives 85.50 dB.
-                        litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format("{0,6:##0.00} dB", Convert.ToSingle(My.MySettings.Default.Volume) - sngNum)
+                        litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format("{0,6:##0.00} dB", My.MySettings.Default.Volume - sngNum)
                         litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", sngNum)
                     End If
                     litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = ""

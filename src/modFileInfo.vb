@@ -306,7 +306,7 @@ L1:
             GoTo L1
          End If
          dateFileTimeOrigin = dateFileTimeOrigin.AddYears(1600)
-         dateFileTimeOrigin = dateFileTimeOrigin.AddMilliseconds(CDbl(BitConverter.ToInt64(BitConverter.GetBytes(ulngFileTimeLocal), 0) \ 10000))
+         dateFileTimeOrigin = dateFileTimeOrigin.AddMilliseconds(BitConverter.ToInt64(BitConverter.GetBytes(ulngFileTimeLocal), 0) \ 10000)
       End If
 
       ' Strips one pair of surrounding quotes. strPath is a ByVal copy, so the caller's string is
@@ -336,9 +336,9 @@ L1:
             intAttributes = CInt(udtFileInfo.dwFileAttributes)
             ' Ticks \ 10000 turns 100-ns units into whole milliseconds and drops the
             ' sub-millisecond part.
-            datCreation = dateFileTimeOrigin.AddMilliseconds(CDbl(CLng(udtFileInfo.ftCreationTime) \ 10000))
-            datLastAccess = dateFileTimeOrigin.AddMilliseconds(CDbl(CLng(udtFileInfo.ftLastAccessTime) \ 10000))
-            datLastWrite = dateFileTimeOrigin.AddMilliseconds(CDbl(CLng(udtFileInfo.ftLastWriteTime) \ 10000))
+            datCreation = dateFileTimeOrigin.AddMilliseconds(CLng(udtFileInfo.ftCreationTime) \ 10000)
+            datLastAccess = dateFileTimeOrigin.AddMilliseconds(CLng(udtFileInfo.ftLastAccessTime) \ 10000)
+            datLastWrite = dateFileTimeOrigin.AddMilliseconds(CLng(udtFileInfo.ftLastWriteTime) \ 10000)
             ' Directories report size 0.
             If udtFileInfo.dwFileAttributes And FILE_ATTRIBUTE_DIRECTORY Then
                lngFileSize = 0
@@ -412,7 +412,7 @@ L2:
             GoTo L1
          End If
          dateFileTimeOrigin = dateFileTimeOrigin.AddYears(1600)
-         dateFileTimeOrigin = dateFileTimeOrigin.AddMilliseconds(CDbl(BitConverter.ToInt64(BitConverter.GetBytes(ulngFileTimeLocal), 0) \ 10000))
+         dateFileTimeOrigin = dateFileTimeOrigin.AddMilliseconds(BitConverter.ToInt64(BitConverter.GetBytes(ulngFileTimeLocal), 0) \ 10000)
       End If
 
       Call Path_Quote(strPath, False)
@@ -549,7 +549,7 @@ L2:
    ''' Appending "" turns Nothing into an empty string before Trim.
    ''' </summary>
    Private Sub Path_Quote(ByRef objPath As Object, Optional ByVal blnQuoteSet As Boolean = True)
-      objPath = Trim((objPath & ""))
+      objPath = Trim(objPath & "")
       If Len(objPath) = 0 Then Exit Sub
 
       If blnQuoteSet = False Then
