@@ -1175,15 +1175,15 @@ ErrorFound:
                                     Select Case My.MySettings.Default.RunType
                                         Case 2
                                             sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text)
-                                            litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format("{0,6:##0.00} dB", sngNum)
-                                            litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", 0)
+                                            litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format(定数.FMT_VOLUME, sngNum)
+                                            litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format(定数.FMT_TRACK_GAIN, 0)
                                             litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = ""
                                         Case 3
                                             sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTextToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
-                                            litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format("{0,6:##0.00} dB", sngNum)
+                                            litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format(定数.FMT_VOLUME, sngNum)
                                             sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text) - 定数.dBTextToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
-                                            litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", sngNum)
-                                            litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", 0)
+                                            litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format(定数.FMT_TRACK_GAIN, sngNum)
+                                            litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = String.Format(定数.FMT_ALBUM_GAIN, 0)
                                     End Select
                             End Select
 
@@ -1406,14 +1406,14 @@ ErrorFound:
                     UpdateFiles(UpdateFiles.Length - 1) = tmpFile
 
                     If strParam = "" Then
-                        litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = "  ?.?? dB"
+                        litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = 定数.FMT_VOLUME_ERR
                         litem.SubItems(定数.COLHI.TRACK_GAIN).Text = ""
                     Else
                         sngNum = Single.Parse(strParam)
                         ' The volume shown is the target minus the gain. Example: target 89.00
                         ' with gain 3.50 gives 85.50 dB.
-                        litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format("{0,6:##0.00} dB", My.MySettings.Default.Volume - sngNum)
-                        litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", sngNum)
+                        litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format(定数.FMT_VOLUME, My.MySettings.Default.Volume - sngNum)
+                        litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format(定数.FMT_TRACK_GAIN, sngNum)
                     End If
                     litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = ""
                     litem.SubItems(定数.COLHI.FILE_STATUS).ForeColor = System.Drawing.SystemColors.WindowText
@@ -1430,9 +1430,9 @@ ErrorFound:
                     litem = lsvMain.FindItemWithText(tmpFile.PathKey, True, 0, True)
                     If litem Is Nothing Then
                     Else
-                        If litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = "  ?.?? dB" Then
+                        If litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = 定数.FMT_VOLUME_ERR Then
                         Else
-                            litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = String.Format("{0,6:#0.00;-#0.00} dB", sngNum)
+                            litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = String.Format(定数.FMT_ALBUM_GAIN, sngNum)
                         End If
                     End If
                 Next
@@ -1532,13 +1532,13 @@ ErrorFound:
                         ' Limits are in MiB against free space on the CopyPath drive. Example:
                         ' CopyStopSize 100 requires 104,857,600 bytes free in place, plus the file
                         ' size when copying.
-                        If lngFreeSize < My.MySettings.Default.CopyStopSize * 1048576L Then
+                        If lngFreeSize < My.MySettings.Default.CopyStopSize * 定数.MB_UNIT Then
                             intErrorCode = 2
                             GoTo ExitProc
                         Else
                         End If
                     Case 1, 2
-                        If lngFreeSize < lngFileSize + My.MySettings.Default.CopyStopSize * 1048576L Then
+                        If lngFreeSize < lngFileSize + My.MySettings.Default.CopyStopSize * 定数.MB_UNIT Then
                             intErrorCode = 3
                             GoTo ExitProc
                         Else
