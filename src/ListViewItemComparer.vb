@@ -30,48 +30,48 @@ L1:
         ' Only the magnitude picks the column. For example, -3 sorts column 3 and then reverses
         ' the result. Values 0, 6, 7 and others match no case and give 0.
         Select Case Math.Abs(_column)
-            Case 1
+            Case 定数.COLHI.TRACK_ALBUM
                 'listviewX.SubItems(1) ～ listviewY.SubItems(1)
                 'の順に比較する
                 compareResult = String.Compare( _
-                        listviewX.SubItems(1).Text, _
-                        listviewY.SubItems(1).Text)
+                        listviewX.SubItems(定数.COLHI.TRACK_ALBUM).Text, _
+                        listviewY.SubItems(定数.COLHI.TRACK_ALBUM).Text)
                 If compareResult = 0 Then
                     compareResult = String.Compare(listviewX.Text, listviewY.Text)
                 End If
-            Case 2
+            Case 定数.COLHI.TRACK_TRACK
                 '2つの列を比較する
                 compareResult = String.Compare( _
-                        listviewX.SubItems(2).Text, _
-                        listviewY.SubItems(2).Text)
+                        listviewX.SubItems(定数.COLHI.TRACK_TRACK).Text, _
+                        listviewY.SubItems(定数.COLHI.TRACK_TRACK).Text)
                 If compareResult = 0 Then
                     compareResult = String.Compare(listviewX.Text, listviewY.Text)
                 End If
-            Case 3
+            Case 定数.COLHI.TRACK_VOLUME
                 '2つの列を比較する
-                ix = 定数.dBTextToNumber(listviewX.SubItems(3).Text)
-                iy = 定数.dBTextToNumber(listviewY.SubItems(3).Text)
+                ix = 定数.dBTextToNumber(listviewX.SubItems(定数.COLHI.TRACK_VOLUME).Text)
+                iy = 定数.dBTextToNumber(listviewY.SubItems(定数.COLHI.TRACK_VOLUME).Text)
                 compareResult = ix.CompareTo(iy)
                 If compareResult = 0 Then
                     compareResult = String.Compare(listviewX.Text, listviewY.Text)
                 End If
-            Case 4
+            Case 定数.COLHI.ALBUM_GAIN
                 '2つの列を比較する
-                ix = 定数.dBTextToNumber(listviewX.SubItems(4).Text)
-                iy = 定数.dBTextToNumber(listviewY.SubItems(4).Text)
+                ix = 定数.dBTextToNumber(listviewX.SubItems(定数.COLHI.ALBUM_GAIN).Text)
+                iy = 定数.dBTextToNumber(listviewY.SubItems(定数.COLHI.ALBUM_GAIN).Text)
                 compareResult = ix.CompareTo(iy)
                 If compareResult = 0 Then
                     compareResult = String.Compare(listviewX.Text, listviewY.Text)
                 End If
-            Case 5
+            Case 定数.COLHI.TRACK_GAIN
                 '2つの列を比較する
-                ix = 定数.dBTextToNumber(listviewX.SubItems(5).Text)
-                iy = 定数.dBTextToNumber(listviewY.SubItems(5).Text)
+                ix = 定数.dBTextToNumber(listviewX.SubItems(定数.COLHI.TRACK_GAIN).Text)
+                iy = 定数.dBTextToNumber(listviewY.SubItems(定数.COLHI.TRACK_GAIN).Text)
                 compareResult = ix.CompareTo(iy)
                 If compareResult = 0 Then
                     compareResult = String.Compare(listviewX.Text, listviewY.Text)
                 End If
-            Case 8
+            Case 定数.COLHI.SORT_PATH
                 compareResult = String.Compare(listviewX.Text, listviewY.Text)
         End Select
 

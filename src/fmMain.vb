@@ -568,12 +568,12 @@ ErrorFound:
 
         On Error GoTo ErrorFound
         For Each litem In lsvMain.SelectedItems
-            If Not KeyList.ContainsKey(litem.SubItems.Item(6).Text) Then KeyList(litem.SubItems.Item(6).Text) = litem.SubItems.Item(6).Text
+            If Not KeyList.ContainsKey(litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text) Then KeyList(litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text) = litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text
             lsvMain.Items.Remove(litem)
         Next
 
         For Each litem In lsvMain.Items
-            If KeyList.ContainsKey(litem.SubItems.Item(6).Text) Then litem.SubItems.Item(4).Text = ""
+            If KeyList.ContainsKey(litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text) Then litem.SubItems.Item(定数.COLHI.ALBUM_GAIN).Text = ""
         Next
 
 ExitProc:
@@ -715,7 +715,7 @@ ErrorFound:
                 button_lock(1)
 
                 For Each litem In lsvMain.Items
-                    litem.SubItems.Item(0).ForeColor = System.Drawing.SystemColors.WindowText
+                    litem.SubItems.Item(定数.COLHI.FILE_STATUS).ForeColor = System.Drawing.SystemColors.WindowText
                 Next
                 intFileItemIndex = 0
                 ' Later batches continue from intFileItemIndex, and UpdateFiles is rebuilt from
@@ -804,7 +804,7 @@ ErrorFound:
             ' Column 0 cannot carry a negative sign, so it is passed as 8 to keep the direction
             ' encoding working for it.
             If e.Column = 0 Then
-                intSelColumn = 8
+                intSelColumn = 定数.COLHI.SORT_PATH
             Else
                 intSelColumn = e.Column
             End If
@@ -949,7 +949,7 @@ ErrorFound:
 
                 lsvMain.Items.Add(litem)
 
-                If Not haKeyList.ContainsKey(litem.SubItems.Item(6).Text) Then haKeyList(litem.SubItems.Item(6).Text) = litem.SubItems.Item(6).Text
+                If Not haKeyList.ContainsKey(litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text) Then haKeyList(litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text) = litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text
 
             End If
         Next
@@ -957,11 +957,11 @@ ErrorFound:
         ' A folder that gained tracks is now a different album, so album gain is cleared on its
         ' older rows as well.
         For Each litem In lsvMain.Items
-            If haKeyList.ContainsKey(litem.SubItems.Item(6).Text) Then litem.SubItems.Item(4).Text = ""
+            If haKeyList.ContainsKey(litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text) Then litem.SubItems.Item(定数.COLHI.ALBUM_GAIN).Text = ""
         Next
 
         ' After the first add, the list is sorted by the album column, ascending.
-        If intSortColumn = 0 Then intSortColumn = 1
+        If intSortColumn = 0 Then intSortColumn = 定数.COLHI.TRACK_ALBUM
         lsvMain.ListViewItemSorter = New ListViewItemComparer(intSortColumn)
 
 ExitProc:
@@ -1087,10 +1087,10 @@ ErrorFound:
 
                 ' WaveGain receives the work name in subitem 7 and reports it back, so results are
                 ' matched on it.
-                svArgs &= """" & litem.SubItems.Item(7).Text & """ "
+                svArgs &= """" & litem.SubItems.Item(定数.COLHI.TRACK_WORK_NAME).Text & """ "
 
                 intFileItemCount = 1
-                litem.SubItems.Item(0).ForeColor = System.Drawing.Color.Blue
+                litem.SubItems.Item(定数.COLHI.FILE_STATUS).ForeColor = System.Drawing.Color.Blue
             Case 1, 3
                 svArgs = "-a " & svArgs
 
@@ -1103,8 +1103,8 @@ ErrorFound:
                     litem = lsvMain.Items.Item(intIndex)
 
                     If intFileItemCount = 0 Then
-                        Album = litem.SubItems.Item(6).Text
-                    ElseIf Album <> litem.SubItems.Item(6).Text Then
+                        Album = litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text
+                    ElseIf Album <> litem.SubItems.Item(定数.COLHI.ALBUM_PATH).Text Then
                         Exit For
                     End If
 
@@ -1114,10 +1114,10 @@ ErrorFound:
                         GoTo ExitProc
                     End If
 
-                    svArgs &= """" & litem.SubItems.Item(7).Text & """ "
+                    svArgs &= """" & litem.SubItems.Item(定数.COLHI.TRACK_WORK_NAME).Text & """ "
 
                     intFileItemCount += 1
-                    litem.SubItems.Item(0).ForeColor = System.Drawing.Color.Blue
+                    litem.SubItems.Item(定数.COLHI.FILE_STATUS).ForeColor = System.Drawing.Color.Blue
                 Next
         End Select
         prs.StartInfo.Arguments = svArgs
