@@ -186,7 +186,7 @@ ErrorFound:
                 Me.cmsRight.Enabled = False
 
                 Select Case My.MySettings.Default.RunType
-                    Case 0, 1
+                    Case 定数.RUNTYPE.RADIO_CALCULATE, 定数.RUNTYPE.ALBUM_CALCULATE
                         Me.tssl1.Visible = True
                         Me.tspb1.Visible = True
                         ' The bar starts at 1 and advances once per analyzed track, so calculate
@@ -196,7 +196,7 @@ ErrorFound:
                         Me.tssl2.Visible = False
                         Me.tspb2.Visible = False
                         Me.tspb2.Value = 0
-                    Case 2, 3
+                    Case 定数.RUNTYPE.RADIO_APPLY, 定数.RUNTYPE.ALBUM_APPLY
 
                         Me.tssl1.Visible = True
                         Me.tspb1.Visible = True
@@ -596,7 +596,7 @@ ErrorFound:
     Private Sub tsmRadioCalculate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmRadioCalculate.Click
         On Error GoTo ErrorFound
 
-        My.MySettings.Default.RunType = 0
+        My.MySettings.Default.RunType = 定数.RUNTYPE.RADIO_CALCULATE
         RunType_Change()
 ExitProc:
         On Error Resume Next
@@ -608,7 +608,7 @@ ErrorFound:
     Private Sub tsmAlbumCalculate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmAlbumCalculate.Click
         On Error GoTo ErrorFound
 
-        My.MySettings.Default.RunType = 1
+        My.MySettings.Default.RunType = 定数.RUNTYPE.ALBUM_CALCULATE
         RunType_Change()
 ExitProc:
         On Error Resume Next
@@ -620,7 +620,7 @@ ErrorFound:
     Private Sub tsmRadioApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmRadioApply.Click
         On Error GoTo ErrorFound
 
-        My.MySettings.Default.RunType = 2
+        My.MySettings.Default.RunType = 定数.RUNTYPE.RADIO_APPLY
         RunType_Change()
 ExitProc:
         On Error Resume Next
@@ -632,7 +632,7 @@ ErrorFound:
     Private Sub tsmAlbumApply_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmAlbumApply.Click
         On Error GoTo ErrorFound
 
-        My.MySettings.Default.RunType = 3
+        My.MySettings.Default.RunType = 定数.RUNTYPE.ALBUM_APPLY
         RunType_Change()
 ExitProc:
         On Error Resume Next
@@ -650,7 +650,7 @@ ErrorFound:
         On Error GoTo ErrorFound
 
         Select Case My.MySettings.Default.RunType
-            Case 0
+            Case 定数.RUNTYPE.RADIO_CALCULATE
                 Me.tsmRadioCalculate.Visible = False
                 Me.tsmAlbumCalculate.Visible = True
                 Me.tsmRadioApply.Visible = True
@@ -658,7 +658,7 @@ ErrorFound:
                 Me.tsbRunType.Text = Me.tsmRadioCalculate.Text
                 Me.tsbRunType.Image = Me.tsmRadioCalculate.Image
                 Me.tsbRunType.ToolTipText = Me.tsmRadioCalculate.ToolTipText
-            Case 1
+            Case 定数.RUNTYPE.ALBUM_CALCULATE
                 Me.tsmRadioCalculate.Visible = True
                 Me.tsmAlbumCalculate.Visible = False
                 Me.tsmRadioApply.Visible = True
@@ -666,7 +666,7 @@ ErrorFound:
                 Me.tsbRunType.Text = Me.tsmAlbumCalculate.Text
                 Me.tsbRunType.Image = Me.tsmAlbumCalculate.Image
                 Me.tsbRunType.ToolTipText = Me.tsmAlbumCalculate.ToolTipText
-            Case 2
+            Case 定数.RUNTYPE.RADIO_APPLY
                 Me.tsmRadioCalculate.Visible = True
                 Me.tsmAlbumCalculate.Visible = True
                 Me.tsmRadioApply.Visible = False
@@ -674,7 +674,7 @@ ErrorFound:
                 Me.tsbRunType.Text = Me.tsmRadioApply.Text
                 Me.tsbRunType.Image = Me.tsmRadioApply.Image
                 Me.tsbRunType.ToolTipText = Me.tsmRadioApply.ToolTipText
-            Case 3
+            Case 定数.RUNTYPE.ALBUM_APPLY
                 Me.tsmRadioCalculate.Visible = True
                 Me.tsmAlbumCalculate.Visible = True
                 Me.tsmRadioApply.Visible = True
@@ -703,9 +703,9 @@ ErrorFound:
         On Error GoTo ErrorFound
         If lsvMain.Items.Count > 0 Then
             Select Case My.MySettings.Default.RunType
-                Case 2
+                Case 定数.RUNTYPE.RADIO_APPLY
                     MsgRes = MsgBox(My.Resources.msgRadioApply, MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, Me.Text)
-                Case 3
+                Case 定数.RUNTYPE.ALBUM_APPLY
                     MsgRes = MsgBox(My.Resources.msgAlbumApply, MsgBoxStyle.OkCancel Or MsgBoxStyle.Question, Me.Text)
                 Case Else
                     MsgRes = MsgBoxResult.Ok
@@ -1052,12 +1052,12 @@ ErrorFound:
         mreOutputData = New System.Threading.ManualResetEvent(False)
 
         Select Case My.MySettings.Default.RunType
-            Case 0, 1
+            Case 定数.RUNTYPE.RADIO_CALCULATE, 定数.RUNTYPE.ALBUM_CALCULATE
                 svArgs &= "-c "
                 ' The gain offset passed to WaveGain is the target minus 89 dB. Example: target
                 ' 92.50 gives "-g 3.50 ", and target 85 gives "-g -4.00 ".
                 svArgs &= String.Format("-g {0:#0.00;-#0.00} ", My.MySettings.Default.Volume - 89D)
-            Case 2, 3
+            Case 定数.RUNTYPE.RADIO_APPLY, 定数.RUNTYPE.ALBUM_APPLY
                 svArgs &= "-y "
 
                 svArgs &= String.Format("-g {0:#0.00;-#0.00} ", My.MySettings.Default.Volume - 89D)
@@ -1073,7 +1073,7 @@ ErrorFound:
         End Select
 
         Select Case My.MySettings.Default.RunType
-            Case 0, 2
+            Case 定数.RUNTYPE.RADIO_CALCULATE, 定数.RUNTYPE.RADIO_APPLY
                 svArgs = "-r " & svArgs
 
                 litem = lsvMain.Items.Item(intFileItemIndex)
@@ -1091,7 +1091,7 @@ ErrorFound:
 
                 intFileItemCount = 1
                 litem.SubItems.Item(定数.COLHI.FILE_STATUS).ForeColor = System.Drawing.Color.Blue
-            Case 1, 3
+            Case 定数.RUNTYPE.ALBUM_CALCULATE, 定数.RUNTYPE.ALBUM_APPLY
                 svArgs = "-a " & svArgs
 
                 Album = ""
@@ -1157,7 +1157,7 @@ ErrorFound:
         Else
 
             Select Case My.MySettings.Default.RunType
-                Case 2, 3
+                Case 定数.RUNTYPE.RADIO_APPLY, 定数.RUNTYPE.ALBUM_APPLY
                     Dim tmpFile As UPDATE_FILEINFO
                     For Each tmpFile In UpdateFiles
 
@@ -1173,12 +1173,12 @@ ErrorFound:
                                 ' to the untouched file.
                                 Case 0, 2
                                     Select Case My.MySettings.Default.RunType
-                                        Case 2
+                                        Case 定数.RUNTYPE.RADIO_APPLY
                                             sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text)
                                             litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format(定数.FMT_VOLUME, sngNum)
                                             litem.SubItems(定数.COLHI.TRACK_GAIN).Text = String.Format(定数.FMT_TRACK_GAIN, 0)
                                             litem.SubItems(定数.COLHI.ALBUM_GAIN).Text = ""
-                                        Case 3
+                                        Case 定数.RUNTYPE.ALBUM_APPLY
                                             sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_VOLUME).Text) + 定数.dBTextToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
                                             litem.SubItems(定数.COLHI.TRACK_VOLUME).Text = String.Format(定数.FMT_VOLUME, sngNum)
                                             sngNum = 定数.dBTextToNumber(litem.SubItems(定数.COLHI.TRACK_GAIN).Text) - 定数.dBTextToNumber(litem.SubItems(定数.COLHI.ALBUM_GAIN).Text)
@@ -1511,13 +1511,13 @@ ErrorFound:
             Else
 
                 Select Case My.MySettings.Default.RunType
-                    Case 0, 1
+                    Case 定数.RUNTYPE.RADIO_CALCULATE, 定数.RUNTYPE.ALBUM_CALCULATE
                         strWorkFile = lviFile.Text
                         ファイル操作モジュール.Path_ShortFileName(strWorkFile)
                         lviFile.SubItems(定数.COLHI.TRACK_WORK_NAME).Text = strWorkFile
 
                         GoTo ExitProc
-                    Case 2, 3
+                    Case 定数.RUNTYPE.RADIO_APPLY, 定数.RUNTYPE.ALBUM_APPLY
 
                     Case Else
                         GoTo ExitProc
