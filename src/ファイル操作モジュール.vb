@@ -986,7 +986,7 @@ L1:
 
         'ファイル情報セット
         WFD = New WIN32_FIND_DATA()
-        WFD.dwFileAttributes = &HB7UL
+        WFD.dwFileAttributes = FILE_ATTRIBUTE_READONLY Or FILE_ATTRIBUTE_HIDDEN Or FILE_ATTRIBUTE_SYSTEM Or FILE_ATTRIBUTE_DIRECTORY Or FILE_ATTRIBUTE_ARCHIVE Or FILE_ATTRIBUTE_NORMAL
 
         '探すパスを指定します。
         strWork = Path_Join(strPath, "*")
@@ -1613,15 +1613,15 @@ L1:
             ' with the target at the same position. Both arrays must then have the same count.
             .fFlags = 0
             '複数コピー
-            If IsArray(objToFile) Then .fFlags = .fFlags Or 1 '.fFlags Or FOF_MULTIDESTFILES
+            If IsArray(objToFile) Then .fFlags = .fFlags Or FOF_MULTIDESTFILES
             '進捗状況非表示
-            .fFlags = .fFlags Or 4 '.fFlags Or FOF_SILENT
+            .fFlags = .fFlags Or FOF_SILENT
             '確認なし
-            .fFlags = .fFlags Or 16  '.fFlags Or FOF_NOCONFIRMATION
+            .fFlags = .fFlags Or FOF_NOCONFIRMATION
             'フォルダー作成確認dialog表示なし
-            .fFlags = .fFlags Or 512  '.fFlags Or FOF_NOCONFIRMMKDIR
+            .fFlags = .fFlags Or FOF_NOCONFIRMMKDIR
             '警告なし
-            .fFlags = .fFlags Or 1024 '.fFlags Or FOF_NOERRORUI
+            .fFlags = .fFlags Or FOF_NOERRORUI
             .fAnyOperationsAborted = 0
             .hNameMappings = System.IntPtr.Zero
             .lpszProgressTitle = Nothing
@@ -1706,11 +1706,11 @@ L1:
             .pFrom = strFromFiles & StrDup(3, vbNullChar)
             .pTo = strToFiles & StrDup(3, vbNullChar)
             .fFlags = 0
-            If IsArray(objToFile) Then .fFlags = .fFlags Or 1 '.fFlags Or FOF_MULTIDESTFILES
-            .fFlags = .fFlags Or 4     '.fFlags Or FOF_SILENT
-            .fFlags = .fFlags Or 16  '.fFlags Or FOF_NOCONFIRMATION
-            .fFlags = .fFlags Or 512     '.fFlags Or FOF_NOCONFIRMMKDIR
-            .fFlags = .fFlags Or 1024     '.fFlags Or FOF_NOERRORUI
+            If IsArray(objToFile) Then .fFlags = .fFlags Or FOF_MULTIDESTFILES
+            .fFlags = .fFlags Or FOF_SILENT
+            .fFlags = .fFlags Or FOF_NOCONFIRMATION
+            .fFlags = .fFlags Or FOF_NOCONFIRMMKDIR
+            .fFlags = .fFlags Or FOF_NOERRORUI
             .fAnyOperationsAborted = 0
             .hNameMappings = System.IntPtr.Zero
             .lpszProgressTitle = Nothing
@@ -1775,10 +1775,10 @@ L1:
             .pFrom = strBefFile & StrDup(3, vbNullChar)
             .pTo = strAftFile & StrDup(3, vbNullChar)
             .fFlags = 0
-            .fFlags = .fFlags Or 4     '.fFlags Or FOF_SILENT
-            .fFlags = .fFlags Or 16  '.fFlags Or FOF_NOCONFIRMATION
-            .fFlags = .fFlags Or 512     '.fFlags Or FOF_NOCONFIRMMKDIR
-            .fFlags = .fFlags Or 1024     '.fFlags Or FOF_NOERRORUI
+            .fFlags = .fFlags Or FOF_SILENT
+            .fFlags = .fFlags Or FOF_NOCONFIRMATION
+            .fFlags = .fFlags Or FOF_NOCONFIRMMKDIR
+            .fFlags = .fFlags Or FOF_NOERRORUI
             .fAnyOperationsAborted = 0
             .hNameMappings = System.IntPtr.Zero
             .lpszProgressTitle = Nothing
@@ -1841,11 +1841,11 @@ L1:
             .pFrom = strFile & StrDup(3, vbNullChar)
             .pTo = Nothing
             .fFlags = 0
-            .fFlags = .fFlags Or 4     '.fFlags Or FOF_SILENT
-            .fFlags = .fFlags Or 16  '.fFlags Or FOF_NOCONFIRMATION
+            .fFlags = .fFlags Or FOF_SILENT
+            .fFlags = .fFlags Or FOF_NOCONFIRMATION
             ' FOF_ALLOWUNDO sends the items to the Recycle Bin rather than deleting them outright.
-            .fFlags = .fFlags Or 64     '.fFlags Or FOF_ALLOWUNDO
-            .fFlags = .fFlags Or 1024     '.fFlags Or FOF_NOERRORUI
+            .fFlags = .fFlags Or FOF_ALLOWUNDO
+            .fFlags = .fFlags Or FOF_NOERRORUI
             .fAnyOperationsAborted = 0
             .hNameMappings = System.IntPtr.Zero
             .lpszProgressTitle = Nothing
