@@ -335,7 +335,7 @@ L1:
         '機能説明  : 
         '履歴      : 2020/11/29 作成
 
-        Const self As Short = -1
+        Const ERROR_COUNT As Short = -1
 
         Dim intWork As Short
         Dim strRoot As String
@@ -343,7 +343,7 @@ L1:
 
         '初期化
         On Error GoTo L1
-        intWork = self
+        intWork = ERROR_COUNT
 
         Path_Quote(strFolder, False)
         '文字あり
@@ -371,7 +371,7 @@ L0:
 
         Exit Function
 L1:
-        Path_FolderCount = -1
+        Path_FolderCount = ERROR_COUNT
         Resume L0
     End Function
 
@@ -2198,7 +2198,7 @@ L1:
 
 
         Dim sRet As String
-        Dim imaxopac As Integer
+        Dim intByteCount As Integer
         sRet = Trim(objPath.ToString)
 
         If (sRet Like """*""" OrElse sRet Like "'*'") Then
@@ -2208,11 +2208,11 @@ L1:
         End If
 
         'パス長さチェック
-        imaxopac = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(sRet)
+        intByteCount = System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(sRet)
         ' Length is measured in Shift_JIS bytes, not characters, so a Japanese name is counted
         ' about twice. For example, 130 double-byte characters give 260 bytes, which reaches
         ' MAX_PATH and gets the prefix.
-        If imaxopac >= MAX_PATH Then
+        If intByteCount >= MAX_PATH Then
 
             If sRet Like "[a-zA-Z]:\*" Then
                 sRet = "\\?\" + sRet
