@@ -700,7 +700,7 @@ ErrorHandler:
         Public Sub Clear()
         Dim cFile As cFileInfo
         Dim cFolder As cFolderInfo
-        Dim sotIndex As Integer
+        Dim intIndex As Integer
             On Error GoTo ErrorHandler
             p_Err = 0
             p_Error = ""
@@ -711,13 +711,13 @@ ErrorHandler:
             Next
             ' Count is read once at the start of the loop. Removing index 0 that many times
             ' empties the list.
-            For sotIndex = 0 To p_Folders.Count - 1
+            For intIndex = 0 To p_Folders.Count - 1
                 p_Folders.RemoveAt(0)
             Next
             For Each cFile In p_Files
                 cFile.Clear()
             Next
-            For sotIndex = 0 To p_Files.Count - 1
+            For intIndex = 0 To p_Files.Count - 1
                 p_Files.RemoveAt(0)
             Next
             p_IsSubFolderScan = True
@@ -1176,7 +1176,7 @@ ErrorHandler:
         Public Sub Clear()
         Dim cFile As cFileInfo
         Dim cFolder As cFolderInfo
-        Dim sotIndex As Integer
+        Dim intIndex As Integer
             On Error GoTo ErrorHandler
             p_Path = ""
             p_FileName = ""
@@ -1197,13 +1197,13 @@ ErrorHandler:
             For Each cFolder In p_Folders
                 cFolder.Clear()
             Next
-            For sotIndex = 0 To p_Folders.Count - 1
+            For intIndex = 0 To p_Folders.Count - 1
                 p_Folders.RemoveAt(0)
             Next
             For Each cFile In p_Files
                 cFile.Clear()
             Next
-            For sotIndex = 0 To p_Files.Count - 1
+            For intIndex = 0 To p_Files.Count - 1
                 p_Files.RemoveAt(0)
             Next
 ExitHandler:
