@@ -385,7 +385,6 @@ ErrorFound:
     End Sub
 
     Private Sub tsmVersion_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsmVersion.Click
-        Dim fm As avVersion = New avVersion
 
         On Error GoTo ErrorFound
 
