@@ -149,7 +149,7 @@ Module ファイル情報モジュール
    Public Function FileAttributes_Get(strFile As String) As Integer
       Static intFileSystemRedirectorType As Short
       Static strSystemFolder As String
-      Dim intStorage As IntPtr = New IntPtr()
+      Dim ptrOldRedirection As IntPtr = New IntPtr()
       Dim intFileAttributes As Integer = -1
       Dim intAPIAttributes As UInteger
 
@@ -177,9 +177,9 @@ Module ファイル情報モジュール
          ' backslash stops a sibling folder whose name merely starts with the same text from
          ' matching.
          If InStr(strFile, strSystemFolder, CompareMethod.Text) Then
-            Wow64DisableWow64FsRedirection(intStorage)
+            Wow64DisableWow64FsRedirection(ptrOldRedirection)
             intAPIAttributes = GetFileAttributes(PathW(strFile))
-            Wow64RevertWow64FsRedirection(intStorage)
+            Wow64RevertWow64FsRedirection(ptrOldRedirection)
          Else
             intAPIAttributes = GetFileAttributes(PathW(strFile))
          End If
@@ -212,7 +212,7 @@ L1:
    Public Function FileAttributes_Set(strFile As String, intAttributes As Integer) As Boolean
       Static intFileSystemRedirectorType As Short
       Static strSystemFolder As String
-      Dim intStorage As IntPtr = New IntPtr()
+      Dim ptrOldRedirection As IntPtr = New IntPtr()
       Dim blnResult As Boolean = False
       Dim intResult As Integer
       Dim uintAttributes As UInteger
@@ -234,9 +234,9 @@ L1:
       uintAttributes = CUInt(intAttributes)
       If intFileSystemRedirectorType = 64 Then
          If InStr(strFile, strSystemFolder, CompareMethod.Text) Then
-            Wow64DisableWow64FsRedirection(intStorage)
+            Wow64DisableWow64FsRedirection(ptrOldRedirection)
             intResult = SetFileAttributes(PathW(strFile), uintAttributes)
-            Wow64RevertWow64FsRedirection(intStorage)
+            Wow64RevertWow64FsRedirection(ptrOldRedirection)
          Else
             intResult = SetFileAttributes(PathW(strFile), uintAttributes)
          End If
@@ -270,7 +270,7 @@ L1:
       Static strSystemFolderEx As String
       Static dateFileTimeOrigin As Date
       Dim udtFileInfo As BY_HANDLE_FILE_INFORMATION
-      Dim intStorage As IntPtr = New IntPtr()
+      Dim ptrOldRedirection As IntPtr = New IntPtr()
       Dim udtFileHandle As IntPtr
       Dim ulngOrigin As ULong
       Dim ulngFileTimeLocal As ULong
@@ -315,12 +315,12 @@ L1:
 
       If intFileTimesSystemRedirectorType = 64 Then
          If InStr(strPath, strSystemFolderEx, CompareMethod.Text) Then
-            Wow64DisableWow64FsRedirection(intStorage)
+            Wow64DisableWow64FsRedirection(ptrOldRedirection)
             ' FILE_FLAG_BACKUP_SEMANTICS lets CreateFile open a directory as well as a file, so
             ' folders also yield times and attributes. Sharing read and write lets a file already
             ' open elsewhere still be queried.
             udtFileHandle = CreateFile(PathW(strPath), GENERIC_READ, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, OPEN_EXISTING, FILE_FLAG_BACKUP_SEMANTICS, IntPtr.Zero)
-            Wow64RevertWow64FsRedirection(intStorage)
+            Wow64RevertWow64FsRedirection(ptrOldRedirection)
          Else
             udtFileHandle = CreateFile(PathW(strPath), GENERIC_READ, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, OPEN_EXISTING, FILE_FLAG_BACKUP_SEMANTICS, IntPtr.Zero)
          End If
@@ -379,7 +379,7 @@ L2:
       Static intFileTimesSystemRedirectorType As Short
       Static strSystemFolderEx As String
       Static dateFileTimeOrigin As Date
-      Dim intStorage As IntPtr = New IntPtr()
+      Dim ptrOldRedirection As IntPtr = New IntPtr()
       Dim udtFileHandle As IntPtr
       Dim ulngOrigin As ULong
       Dim ulngFileTimeLocal As ULong
@@ -419,9 +419,9 @@ L2:
 
       If intFileTimesSystemRedirectorType = 64 Then
          If InStr(strPath, strSystemFolderEx, CompareMethod.Text) Then
-            Wow64DisableWow64FsRedirection(intStorage)
+            Wow64DisableWow64FsRedirection(ptrOldRedirection)
             udtFileHandle = CreateFile(PathW(strPath), GENERIC_WRITE, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, OPEN_EXISTING, FILE_FLAG_BACKUP_SEMANTICS, IntPtr.Zero)
-            Wow64RevertWow64FsRedirection(intStorage)
+            Wow64RevertWow64FsRedirection(ptrOldRedirection)
          Else
             udtFileHandle = CreateFile(PathW(strPath), GENERIC_WRITE, FILE_SHARE_READ Or FILE_SHARE_WRITE, 0, OPEN_EXISTING, FILE_FLAG_BACKUP_SEMANTICS, IntPtr.Zero)
          End If
