@@ -333,14 +333,14 @@ End Function
 '-----------------------------------------------------------------------
 '   フォルダータイプ名
 '-----------------------------------------------------------------------
-    Static sftp_SysftypName As String
+    Static stc_SystemFolderTypeName As String
 '-----------------------------------------------------------------------
 '   変数
 '-----------------------------------------------------------------------
-        If sftp_SysftypName Is Nothing Then
+        If stc_SystemFolderTypeName Is Nothing Then
             ' A Static string starts as Nothing. It is set to "" here so the Length test below is
             ' safe.
-            sftp_SysftypName = ""
+            stc_SystemFolderTypeName = ""
         End If
 '-----------------------------------------------------------------------
 '   フォルダータイプ名取得 (v95.41m 2012/06/08)
@@ -348,11 +348,11 @@ End Function
         On Error GoTo ErrorHandler
         ' Empty means not fetched yet. A failed lookup leaves it empty, so the next call tries
         ' again. Once set, the value is kept for the life of the process.
-        If 0 = sftp_SysftypName.Length() Then
+        If 0 = stc_SystemFolderTypeName.Length() Then
             ' Late-bound FileSystemObject call. It needs Option Strict Off in this file. The type
             ' name of the system folder serves as the type name for every folder.
             Dim objFSO = CreateObject("Scripting.FileSystemObject")
-            sftp_SysftypName = objFSO.getfolder(Path_SystemFolder()).type
+            stc_SystemFolderTypeName = objFSO.getfolder(Path_SystemFolder()).type
             objFSO = Nothing
         End If
 ExitHandler:
@@ -361,7 +361,7 @@ ExitHandler:
 '-----------------------------------------------------------------------
         On Error Resume Next
 '   戻り値
-    Path_FolderTypeName = sftp_SysftypName
+    Path_FolderTypeName = stc_SystemFolderTypeName
     Exit Function
 ErrorHandler:
     Return ""
